@@ -49,7 +49,7 @@ Partial Class ChooseFamilyID
         '
         'btnOK
         '
-        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOK.Enabled = False
         Me.btnOK.Location = New System.Drawing.Point(237, 287)
         Me.btnOK.Name = "btnOK"
@@ -60,7 +60,7 @@ Partial Class ChooseFamilyID
         '
         'btnCancel
         '
-        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.Location = New System.Drawing.Point(318, 287)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(75, 23)

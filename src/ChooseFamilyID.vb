@@ -1,11 +1,16 @@
 Imports Microsoft.Practices.ObjectBuilder
 
+''' <summary>
+''' Pop-up listing the clinic's roster family identifiers. OK assigns the selected one to the
+''' current family and saves the roster without it.
+''' </summary>
 Public Class ChooseFamilyID
     Implements IChooseFamilyID
 
 #Region "Presenter"
     Private _presenter As ChooseFamilyIDPresenter = Nothing
     Private _currentID As Integer = 0
+    Private _currentGridRow As Integer = 0
 
     Public Sub New()
         InitializeComponent()
@@ -38,8 +43,10 @@ Public Class ChooseFamilyID
         ' Zero means no usable family ID is selected.
         If (_currentID <> 0) Then
             _presenter.FFID = _currentID
-            ' The form stays open if the removal returns False.
-            If (_presenter.RemoveFFID(bsFFIDs.Current)) Then
+            ' Removal runs only when the binding source's current item has the same identifier as
+            ' the grid selection. The form stays open if the removal returns False.
+            If CType(bsFFIDs.Current, ClinicServicesDataModule.Interface.BusinessEntities.Custom.cClinicRosterFamily).FFFamilyID = _currentID AndAlso _
+                _presenter.RemoveFFID(bsFFIDs.Current) Then
                 Me.Close()
             End If
         End If
@@ -66,6 +73,7 @@ Public Class ChooseFamilyID
             ' Column 0 holds the family ID. CurrentRow can be Nothing on an empty grid; the
             ' exception is caught and gives 0.
             _currentID = CType(grdResults.Item(0, grdResults.CurrentRow.Index).Value, Integer)
+            _currentGridRow = grdResults.CurrentRow.Index
         Catch ex As Exception
             _currentID = 0
         End Try
