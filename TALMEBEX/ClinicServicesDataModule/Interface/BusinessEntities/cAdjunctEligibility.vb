@@ -1,0 +1,48 @@
+Namespace ClinicServicesDataModule.Interface.BusinessEntities
+
+    ''' <summary>
+    ''' Adjunct (program-based) income eligibility of a participant under an income determination.
+    ''' </summary>
+    Public Class cAdjunctEligibility
+        Inherits BusinessEntityBase
+
+        Private _part_ID As Guid
+        Private _incD_ID As Guid
+        Private _adjunctTypeCd As String
+
+        ''' <summary>
+        ''' A record as loaded.
+        ''' </summary>
+        Public Sub New()
+        End Sub
+
+        Public Property Part_ID() As Guid
+            Get
+                Return _part_ID
+            End Get
+            Set(ByVal value As Guid)
+                _part_ID = value
+            End Set
+        End Property
+
+        Public Property IncD_ID() As Guid
+            Get
+                Return _incD_ID
+            End Get
+            Set(ByVal value As Guid)
+                _incD_ID = value
+            End Set
+        End Property
+
+        Public Property AdjunctTypeCd() As String
+            Get
+                Return _adjunctTypeCd
+            End Get
+            Set(ByVal value As String)
+                _adjunctTypeCd = value
+            End Set
+        End Property
+
+    End Class
+
+End Namespace

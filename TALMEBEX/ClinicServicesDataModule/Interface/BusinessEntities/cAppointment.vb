@@ -1,0 +1,71 @@
+Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
+
+Namespace ClinicServicesDataModule.Interface.BusinessEntities
+
+    ''' <summary>
+    ''' An appointment of the family, with the participants it is for. Type "0" is a nutrition
+    ''' appointment.
+    ''' </summary>
+    Public Class cAppointment
+        Inherits BusinessEntityBase
+
+        Private _benF_ID As Guid
+        Private _appointmentTypeCd As String
+        Private _appointmentDt As DateTimeOffset?
+        Private _cAppointmentParticipantList As New ClientList(Of cAppointmentParticipant)
+        Private _cAppointmentParticipantDeletedList As New ClientList(Of cAppointmentParticipant)
+
+        ''' <summary>
+        ''' A record as loaded.
+        ''' </summary>
+        Public Sub New()
+        End Sub
+
+        Public Property BenF_ID() As Guid
+            Get
+                Return _benF_ID
+            End Get
+            Set(ByVal value As Guid)
+                _benF_ID = value
+            End Set
+        End Property
+
+        Public Property AppointmentTypeCd() As String
+            Get
+                Return _appointmentTypeCd
+            End Get
+            Set(ByVal value As String)
+                _appointmentTypeCd = value
+            End Set
+        End Property
+
+        Public Property AppointmentDt() As DateTimeOffset?
+            Get
+                Return _appointmentDt
+            End Get
+            Set(ByVal value As DateTimeOffset?)
+                _appointmentDt = value
+            End Set
+        End Property
+
+        Public Property cAppointmentParticipantList() As ClientList(Of cAppointmentParticipant)
+            Get
+                Return _cAppointmentParticipantList
+            End Get
+            Set(ByVal value As ClientList(Of cAppointmentParticipant))
+                _cAppointmentParticipantList = If(value, New ClientList(Of cAppointmentParticipant))
+            End Set
+        End Property
+
+        Public Property cAppointmentParticipantDeletedList() As ClientList(Of cAppointmentParticipant)
+            Get
+                Return _cAppointmentParticipantDeletedList
+            End Get
+            Set(ByVal value As ClientList(Of cAppointmentParticipant))
+                _cAppointmentParticipantDeletedList = If(value, New ClientList(Of cAppointmentParticipant))
+            End Set
+        End Property
+
+    End Class
+
+End Namespace

@@ -1,0 +1,48 @@
+Namespace ClinicServicesDataModule.Interface.BusinessEntities
+
+    ''' <summary>
+    ''' The ending of a certification before its end date, with its reason.
+    ''' </summary>
+    Public Class cCertificationTermination
+        Inherits BusinessEntityBase
+
+        Private _cert_ID As Guid
+        Private _terminationDt As DateTimeOffset
+        Private _certTermReasonCd As String
+
+        ''' <summary>
+        ''' A record as loaded.
+        ''' </summary>
+        Public Sub New()
+        End Sub
+
+        Public Property Cert_ID() As Guid
+            Get
+                Return _cert_ID
+            End Get
+            Set(ByVal value As Guid)
+                _cert_ID = value
+            End Set
+        End Property
+
+        Public Property TerminationDt() As DateTimeOffset
+            Get
+                Return _terminationDt
+            End Get
+            Set(ByVal value As DateTimeOffset)
+                _terminationDt = value
+            End Set
+        End Property
+
+        Public Property CertTermReasonCd() As String
+            Get
+                Return _certTermReasonCd
+            End Get
+            Set(ByVal value As String)
+                _certTermReasonCd = value
+            End Set
+        End Property
+
+    End Class
+
+End Namespace

@@ -1,0 +1,68 @@
+Namespace ClinicServicesDataModule.Interface.BusinessEntities
+
+    ''' <summary>
+    ''' An EBT card of an income family. StatusCd A is an active card.
+    ''' </summary>
+    Public Class cEBTCard
+        Inherits BusinessEntityBase
+
+        Private _incF_ID As Guid
+        Private _cardNr As String
+        Private _statusCd As String
+        Private _issueDt As DateTimeOffset?
+        Private _deactivatedDt As DateTimeOffset?
+
+        ''' <summary>
+        ''' A record as loaded.
+        ''' </summary>
+        Public Sub New()
+        End Sub
+
+        Public Property IncF_ID() As Guid
+            Get
+                Return _incF_ID
+            End Get
+            Set(ByVal value As Guid)
+                _incF_ID = value
+            End Set
+        End Property
+
+        Public Property CardNr() As String
+            Get
+                Return _cardNr
+            End Get
+            Set(ByVal value As String)
+                _cardNr = value
+            End Set
+        End Property
+
+        Public Property StatusCd() As String
+            Get
+                Return _statusCd
+            End Get
+            Set(ByVal value As String)
+                _statusCd = value
+            End Set
+        End Property
+
+        Public Property IssueDt() As DateTimeOffset?
+            Get
+                Return _issueDt
+            End Get
+            Set(ByVal value As DateTimeOffset?)
+                _issueDt = value
+            End Set
+        End Property
+
+        Public Property DeactivatedDt() As DateTimeOffset?
+            Get
+                Return _deactivatedDt
+            End Get
+            Set(ByVal value As DateTimeOffset?)
+                _deactivatedDt = value
+            End Set
+        End Property
+
+    End Class
+
+End Namespace

@@ -1,0 +1,60 @@
+Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
+
+Namespace ClinicServicesDataModule.Interface.BusinessEntities
+
+    ''' <summary>
+    ''' A risk assessment of a participant and the risks assessed.
+    ''' </summary>
+    Public Class cRiskHeader
+        Inherits BusinessEntityBase
+
+        Private _part_ID As Guid
+        Private _recordedDt As DateTimeOffset
+        Private _cRiskDetList As New ClientList(Of cRiskDet)
+        Private _cRiskDetDeletedList As New ClientList(Of cRiskDet)
+
+        ''' <summary>
+        ''' A record as loaded.
+        ''' </summary>
+        Public Sub New()
+        End Sub
+
+        Public Property Part_ID() As Guid
+            Get
+                Return _part_ID
+            End Get
+            Set(ByVal value As Guid)
+                _part_ID = value
+            End Set
+        End Property
+
+        Public Property RecordedDt() As DateTimeOffset
+            Get
+                Return _recordedDt
+            End Get
+            Set(ByVal value As DateTimeOffset)
+                _recordedDt = value
+            End Set
+        End Property
+
+        Public Property cRiskDetList() As ClientList(Of cRiskDet)
+            Get
+                Return _cRiskDetList
+            End Get
+            Set(ByVal value As ClientList(Of cRiskDet))
+                _cRiskDetList = If(value, New ClientList(Of cRiskDet))
+            End Set
+        End Property
+
+        Public Property cRiskDetDeletedList() As ClientList(Of cRiskDet)
+            Get
+                Return _cRiskDetDeletedList
+            End Get
+            Set(ByVal value As ClientList(Of cRiskDet))
+                _cRiskDetDeletedList = If(value, New ClientList(Of cRiskDet))
+            End Set
+        End Property
+
+    End Class
+
+End Namespace

@@ -1,0 +1,69 @@
+Namespace ClinicServicesDataModule.Interface.BusinessEntities
+
+    ''' <summary>
+    ''' A serialized inventory item (such as a breast pump, type BPMP) issued to a participant,
+    ''' until it is returned.
+    ''' </summary>
+    Public Class cSerializedInventoryItemIssued
+        Inherits BusinessEntityBase
+
+        Private _part_ID As Guid
+        Private _itemTypeCd As String
+        Private _serialNr As String
+        Private _issueDt As DateTimeOffset
+        Private _returnDt As DateTimeOffset?
+
+        ''' <summary>
+        ''' A record as loaded.
+        ''' </summary>
+        Public Sub New()
+        End Sub
+
+        Public Property Part_ID() As Guid
+            Get
+                Return _part_ID
+            End Get
+            Set(ByVal value As Guid)
+                _part_ID = value
+            End Set
+        End Property
+
+        Public Property ItemTypeCd() As String
+            Get
+                Return _itemTypeCd
+            End Get
+            Set(ByVal value As String)
+                _itemTypeCd = value
+            End Set
+        End Property
+
+        Public Property SerialNr() As String
+            Get
+                Return _serialNr
+            End Get
+            Set(ByVal value As String)
+                _serialNr = value
+            End Set
+        End Property
+
+        Public Property IssueDt() As DateTimeOffset
+            Get
+                Return _issueDt
+            End Get
+            Set(ByVal value As DateTimeOffset)
+                _issueDt = value
+            End Set
+        End Property
+
+        Public Property ReturnDt() As DateTimeOffset?
+            Get
+                Return _returnDt
+            End Get
+            Set(ByVal value As DateTimeOffset?)
+                _returnDt = value
+            End Set
+        End Property
+
+    End Class
+
+End Namespace
