@@ -34,11 +34,6 @@ Namespace ClinicProxyService
         Function SaveRosterMemberIds(ByVal clinicID As Guid, ByVal roster As MemberRosterDatasetEntity) As MemberRosterDatasetEntity
 
         ''' <summary>
-        ''' The clinic with that ID, or Nothing.
-        ''' </summary>
-        Function GetClinic(ByVal clinicID As Guid) As ClinicEntity
-
-        ''' <summary>
         ''' Searches the participants of every clinic of the state. A name whose wild flag is set is
         ''' a pattern in which % stands for any run of characters ("Smi%"); otherwise the name must
         ''' equal the participant's. Case and surrounding blanks do not count, and a blank name

@@ -12,13 +12,12 @@ Imports TALMEBEX.Services.ClinicServices.BusinessObjects
 Namespace Backend
 
     ''' <summary>
-    ''' The clinic back end over the files of one data folder: clinics.tsv, familyroster.tsv,
+    ''' The clinic back end over the files of one data folder: familyroster.tsv,
     ''' memberroster.tsv and participants.tsv.
     ''' </summary>
     Public Class ClinicBackendService
         Implements IClinicProxyService, ISystemAdminClinicService
 
-        Private Const ClinicsFile As String = "clinics.tsv"
         Private Const FamilyRosterFile As String = "familyroster.tsv"
         Private Const MemberRosterFile As String = "memberroster.tsv"
         Private Const ParticipantsFile As String = "participants.tsv"
@@ -135,26 +134,6 @@ Namespace Backend
                 file.Write(filePath)
                 Return True
             End SyncLock
-        End Function
-
-#End Region
-
-#Region " Clinics "
-
-        ''' <summary>
-        ''' The clinic with that ID from clinics.tsv (columns ClinicID, ClinicNr, Name), or Nothing.
-        ''' </summary>
-        Public Function GetClinic(ByVal clinicID As Guid) As ClinicEntity Implements IClinicProxyService.GetClinic
-            Dim file As DataFile = DataFile.Read(Path.Combine(_dataFolder, ClinicsFile))
-            Dim found As String() = file.Rows.FirstOrDefault(Function(row) file.GetGuid(row, "ClinicID") = clinicID)
-            If found Is Nothing Then
-                Return Nothing
-            End If
-            Dim clinic As New ClinicEntity
-            clinic.ID = clinicID
-            clinic.ClinicNr = file.GetText(found, "ClinicNr")
-            clinic.Name = file.GetText(found, "Name")
-            Return clinic
         End Function
 
 #End Region
