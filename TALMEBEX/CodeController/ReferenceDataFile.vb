@@ -17,16 +17,12 @@ Namespace CodeController
 
         ''' <summary>
         ''' folder is the controller's folder under TALMEBEX/ (e.g. "CodeController"), fileName
-        ''' the file in it (e.g. "codes.tsv"). The resource is looked up under the name
-        ''' TALMEBEX.&lt;folder&gt;.&lt;file&gt;, then under TALMEBEX.&lt;file&gt;, the name the
-        ''' Visual Basic build gives an embedded file when nothing names it (it leaves the folders
-        ''' out).
+        ''' the file in it (e.g. "codes.tsv"); the resource is TALMEBEX.&lt;folder&gt;.&lt;file&gt;.
         ''' </summary>
         Public Sub New(ByVal folder As String, ByVal fileName As String)
             Dim owner As Assembly = GetType(ReferenceDataFile).Assembly
-            Dim candidates As String() = {"TALMEBEX." & folder.Replace("/"c, "."c) & "." & fileName, "TALMEBEX." & fileName}
-            _resourceName = candidates.FirstOrDefault(Function(name) owner.GetManifestResourceInfo(name) IsNot Nothing)
-            If _resourceName Is Nothing Then
+            _resourceName = "TALMEBEX." & folder.Replace("/"c, "."c) & "." & fileName
+            If owner.GetManifestResourceInfo(_resourceName) Is Nothing Then
                 Throw New InvalidOperationException("The reference data file " & folder & "/" & fileName & " is not embedded in " & owner.GetName().Name & ".")
             End If
             Dim stream As Stream = owner.GetManifestResourceStream(_resourceName)

@@ -6,8 +6,8 @@ Imports TALMEBEX.Services.ClinicServices.BusinessObjects
 
 Public Class RosterTests
 
-    Private Shared ReadOnly ClinicA As New Guid("e8691152-c9c9-44e3-a279-fcd54102d2b4")
-    Private Shared ReadOnly ClinicB As New Guid("36fc4934-c692-49b2-a67f-e66de636d925")
+    Private Shared ReadOnly ClinicA As New Guid("c1000000-0000-0000-0000-000000000001")
+    Private Shared ReadOnly ClinicB As New Guid("c1000000-0000-0000-0000-000000000002")
 
     ''' <summary>
     ''' As the Choose Family ID pop-up does it: read, move the chosen ID to the deleted list, save.
