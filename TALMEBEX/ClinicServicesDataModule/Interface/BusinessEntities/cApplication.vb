@@ -1,3 +1,4 @@
+Imports TALMEBEX.Infrastructure.Interface
 Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
 
 Namespace ClinicServicesDataModule.Interface.BusinessEntities
@@ -16,6 +17,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _vOCLastCertEndDt As DateTimeOffset?
         Private _vOCBenefitStartDt As DateTimeOffset?
         Private _vOCBenefitEndDt As DateTimeOffset?
+        Private _participant As cParticipant
         Private _cCertificationList As New ClientList(Of cCertification)
         Private _cCertificationDeletedList As New ClientList(Of cCertification)
         Private _cParticipantStatusList As New ClientList(Of cParticipantStatus)
@@ -47,6 +49,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <RequiredValueValidator(9001, "Application Date"), DateNotInFutureValidator(9024, "Application Date")>
         Public Property ApplicationDt() As DateTimeOffset
             Get
                 Return _applicationDt
@@ -56,6 +59,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <RequiredValueValidator(9001, "Application Type")>
         Public Property ApplicationTypeCd() As String
             Get
                 Return _applicationTypeCd
@@ -136,6 +140,52 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
                 _cParticipantStatusDeletedList = If(value, New ClientList(Of cParticipantStatus))
             End Set
         End Property
+
+        Public Const RegularType As String = "REG"
+        Public Const PreCertifyType As String = "PREC"
+        Public Const VOCType As String = "VOC"
+
+        ''' <summary>
+        ''' The participant record the application belongs to; Nothing until linked.
+        ''' </summary>
+        Public ReadOnly Property Participant() As cParticipant
+            Get
+                Return _participant
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Links the application to its participant record and its certifications to the
+        ''' application.
+        ''' </summary>
+        Friend Sub LinkTo(ByVal participant As cParticipant)
+            _participant = participant
+            For Each certification As cCertification In _cCertificationList.Concat(_cCertificationDeletedList)
+                certification.LinkTo(Me)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' A verification of certification (type VOC) from another agency.
+        ''' </summary>
+        Public ReadOnly Property IsVOC() As Boolean
+            Get
+                Return HasType(VOCType)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' A precertified application (type PREC).
+        ''' </summary>
+        Public ReadOnly Property IsPreCertify() As Boolean
+            Get
+                Return HasType(PreCertifyType)
+            End Get
+        End Property
+
+        Private Function HasType(ByVal code As String) As Boolean
+            Return _applicationTypeCd IsNot Nothing AndAlso String.Equals(_applicationTypeCd.Trim(), code, StringComparison.OrdinalIgnoreCase)
+        End Function
 
     End Class
 

@@ -14,6 +14,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _benefitBeginDt As DateTimeOffset?
         Private _certificationEndDt As DateTimeOffset
         Private _categoricalEligibilityEndDt As DateTimeOffset
+        Private _application As cApplication
         Private _cCertificationTerminationList As New ClientList(Of cCertificationTermination)
         Private _cCertificationTerminationDeletedList As New ClientList(Of cCertificationTermination)
 
@@ -84,6 +85,68 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             Set(ByVal value As ClientList(Of cCertificationTermination))
                 _cCertificationTerminationDeletedList = If(value, New ClientList(Of cCertificationTermination))
             End Set
+        End Property
+
+        ''' <summary>
+        ''' The application the certification belongs to; Nothing until linked.
+        ''' </summary>
+        Public ReadOnly Property Application() As cApplication
+            Get
+                Return _application
+            End Get
+        End Property
+
+        Friend Sub LinkTo(ByVal application As cApplication)
+            _application = application
+        End Sub
+
+        ''' <summary>
+        ''' A certification of a VOC application; False until linked to its application.
+        ''' </summary>
+        Public ReadOnly Property IsVOC() As Boolean
+            Get
+                Return _application IsNot Nothing AndAlso _application.IsVOC
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The date benefits start from: the benefit begin date when there is one, else the start
+        ''' date.
+        ''' </summary>
+        Public ReadOnly Property StartDtToUse() As DateTimeOffset
+            Get
+                Return If(_benefitBeginDt, _startDt)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' True when day lies within the certification's start and end dates (both included).
+        ''' </summary>
+        Public Function Covers(ByVal day As Date) As Boolean
+            Return _startDt.Date <= day.Date AndAlso day.Date <= _certificationEndDt.Date
+        End Function
+
+        ''' <summary>
+        ''' The last day of day's month, without the time of day.
+        ''' </summary>
+        Public Function GetMonthLastDay(ByVal day As Date) As Date
+            Return New Date(day.Year, day.Month, Date.DaysInMonth(day.Year, day.Month))
+        End Function
+
+        ''' <summary>
+        ''' The newest termination (latest TerminationDt, the later in the list on a tie); Nothing
+        ''' when there is none.
+        ''' </summary>
+        Public ReadOnly Property LatestTermination() As cCertificationTermination
+            Get
+                Dim result As cCertificationTermination = Nothing
+                For Each termination As cCertificationTermination In _cCertificationTerminationList
+                    If result Is Nothing OrElse termination.TerminationDt >= result.TerminationDt Then
+                        result = termination
+                    End If
+                Next
+                Return result
+            End Get
         End Property
 
     End Class

@@ -43,6 +43,19 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' The termination reason as loaded (OriginalValues); the current reason when the
+        ''' original values were not taken.
+        ''' </summary>
+        Public ReadOnly Property OriginalCertTermReasonCd() As String
+            Get
+                If OriginalValues.ContainsKey("CertTermReasonCd") Then
+                    Return CStr(OriginalValues("CertTermReasonCd"))
+                End If
+                Return _certTermReasonCd
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -63,6 +63,19 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        Public Const ActiveStatus As String = "A"
+
+        ''' <summary>
+        ''' A card with status A that has not been deactivated (no deactivation date, or one still
+        ''' to come).
+        ''' </summary>
+        Public ReadOnly Property IsAnActiveCard() As Boolean
+            Get
+                Return _statusCd IsNot Nothing AndAlso String.Equals(_statusCd.Trim(), ActiveStatus, StringComparison.OrdinalIgnoreCase) AndAlso _
+                    (Not _deactivatedDt.HasValue OrElse _deactivatedDt.Value > DateTimeOffset.Now)
+            End Get
+        End Property
+
     End Class
 
 End Namespace

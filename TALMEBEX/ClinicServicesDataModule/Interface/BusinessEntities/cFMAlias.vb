@@ -1,3 +1,5 @@
+Imports TALMEBEX.Infrastructure.Interface
+
 Namespace ClinicServicesDataModule.Interface.BusinessEntities
 
     ''' <summary>
@@ -42,6 +44,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <RequiredValueValidator(9001, "First Name"), StringLengthValidator(30, 9005, "First Name")>
         Public Property FirstName() As String
             Get
                 Return _firstName
@@ -51,6 +54,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <StringLengthValidator(30, 9005, "Middle Name")>
         Public Property MiddleName() As String
             Get
                 Return _middleName
@@ -60,6 +64,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <RequiredValueValidator(9001, "Last Name"), StringLengthValidator(30, 9005, "Last Name")>
         Public Property LastName() As String
             Get
                 Return _lastName
@@ -69,6 +74,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <StringLengthValidator(10, 9005, "Suffix")>
         Public Property LastNameSuffix() As String
             Get
                 Return _lastNameSuffix
@@ -78,6 +84,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <RequiredValueValidator(9001, "Effective Date"), DateNotInFutureValidator(9024, "Effective Date")>
         Public Property RecordedDt() As DateTimeOffset?
             Get
                 Return _recordedDt
@@ -103,6 +110,18 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             Set(ByVal value As DateTimeOffset?)
                 _modifiedDt = value
             End Set
+        End Property
+
+        ''' <summary>
+        ''' The time of the last change in local time; Date.MinValue when there is none.
+        ''' </summary>
+        Public ReadOnly Property LocalModifiedDt() As Date
+            Get
+                If _modifiedDt.HasValue Then
+                    Return _modifiedDt.Value.LocalDateTime
+                End If
+                Return Date.MinValue
+            End Get
         End Property
 
     End Class

@@ -87,6 +87,15 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' True when the upload status is closed (cIncomeFamily.ClosedUploadStatus).
+        ''' </summary>
+        Public ReadOnly Property IsClosed() As Boolean
+            Get
+                Return _uploadStatusCd IsNot Nothing AndAlso String.Equals(_uploadStatusCd.Trim(), cIncomeFamily.ClosedUploadStatus, StringComparison.OrdinalIgnoreCase)
+            End Get
+        End Property
+
     End Class
 
 End Namespace

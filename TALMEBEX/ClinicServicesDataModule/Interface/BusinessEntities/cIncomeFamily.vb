@@ -184,6 +184,58 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' Upload status of a determination that is closed and no longer current.
+        ''' </summary>
+        Public Const ClosedUploadStatus As String = "RCLO"
+
+        ''' <summary>
+        ''' True while the income family has not ended: no end date, or an end date still to come.
+        ''' </summary>
+        Public ReadOnly Property IsOpen() As Boolean
+            Get
+                Return Not _endDt.HasValue OrElse _endDt.Value > DateTimeOffset.Now
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' True when the description is the given name as descriptions hold it: trimmed, cut to
+        ''' 40 characters, compared without regard to case. A blank name matches nothing.
+        ''' </summary>
+        Public Function IsNamed(ByVal name As String) As Boolean
+            If String.IsNullOrWhiteSpace(name) OrElse _description Is Nothing Then
+                Return False
+            End If
+            Dim key As String = name.Trim()
+            If key.Length > 40 Then
+                key = key.Substring(0, 40)
+            End If
+            Dim own As String = _description.Trim()
+            If own.Length > 40 Then
+                own = own.Substring(0, 40)
+            End If
+            Return String.Equals(own.Trim(), key.Trim(), StringComparison.CurrentCultureIgnoreCase)
+        End Function
+
+        ''' <summary>
+        ''' The latest determination (by DeterminationDt, the later in the list on a tie) whose
+        ''' upload status is not closed (RCLO); Nothing when there is none.
+        ''' </summary>
+        Public ReadOnly Property CurrentIncomeDeterm() As cIncomeDeterm
+            Get
+                Dim result As cIncomeDeterm = Nothing
+                For Each determ As cIncomeDeterm In _cIncomeDetermList
+                    If determ.IsClosed Then
+                        Continue For
+                    End If
+                    If result Is Nothing OrElse determ.DeterminationDt >= result.DeterminationDt Then
+                        result = determ
+                    End If
+                Next
+                Return result
+            End Get
+        End Property
+
     End Class
 
 End Namespace

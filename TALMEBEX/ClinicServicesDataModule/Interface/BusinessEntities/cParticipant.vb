@@ -1,3 +1,4 @@
+Imports TALMEBEX.Infrastructure.Interface
 Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
 
 Namespace ClinicServicesDataModule.Interface.BusinessEntities
@@ -95,6 +96,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <RequiredValueValidator(9001, "Sex")>
         Public Property SexCd() As String
             Get
                 Return _sexCd
@@ -113,6 +115,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <StringLengthValidator(50, 9005, "Sex - Other")>
         Public Property OtherGender() As String
             Get
                 Return _otherGender
@@ -122,6 +125,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <StringLengthValidator(50, 9005, "Orientation - Other")>
         Public Property OtherOrientation() As String
             Get
                 Return _otherOrientation
@@ -194,6 +198,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <DateNotInFutureValidator(9024, "Entered Foster Care Date")>
         Public Property FosterChildDt() As DateTimeOffset?
             Get
                 Return _fosterChildDt
@@ -203,6 +208,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <DateNotInFutureValidator(9024, "Changed Foster Families Date")>
         Public Property FosterChildChangeDt() As DateTimeOffset?
             Get
                 Return _fosterChildChangeDt

@@ -94,6 +94,19 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' The WIC status code (A, P, T or D) trimmed and in capitals; an empty string when there
+        ''' is none.
+        ''' </summary>
+        Public ReadOnly Property StatusCode() As String
+            Get
+                If _wICStatusCd Is Nothing Then
+                    Return String.Empty
+                End If
+                Return _wICStatusCd.Trim().ToUpperInvariant()
+            End Get
+        End Property
+
     End Class
 
 End Namespace

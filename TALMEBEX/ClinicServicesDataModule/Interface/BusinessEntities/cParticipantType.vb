@@ -1,3 +1,5 @@
+Imports TALMEBEX.Infrastructure.Interface
+
 Namespace ClinicServicesDataModule.Interface.BusinessEntities
 
     ''' <summary>
@@ -36,6 +38,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <RequiredValueValidator(9001, "Participant Category")>
         Public Property ParticipantTypeCD() As String
             Get
                 Return _participantTypeCD
@@ -45,6 +48,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        <DateNotInFutureValidator(9024, "Participant Category Date")>
         Public Property EffectiveDt() As DateTimeOffset
             Get
                 Return _effectiveDt
@@ -61,6 +65,19 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             Set(ByVal value As Guid)
                 _insertStfpID = value
             End Set
+        End Property
+
+        ''' <summary>
+        ''' The category code (I, C, P, B or N) trimmed and in capitals; an empty string when
+        ''' there is none.
+        ''' </summary>
+        Public ReadOnly Property Category() As String
+            Get
+                If _participantTypeCD Is Nothing Then
+                    Return String.Empty
+                End If
+                Return _participantTypeCD.Trim().ToUpperInvariant()
+            End Get
         End Property
 
     End Class

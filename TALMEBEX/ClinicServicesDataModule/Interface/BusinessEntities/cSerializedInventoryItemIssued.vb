@@ -64,6 +64,24 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' True when the item is of the given type (codes compared trimmed, without regard to
+        ''' case).
+        ''' </summary>
+        Public Function IsOfType(ByVal itemType As String) As Boolean
+            Return _itemTypeCd IsNot Nothing AndAlso String.Equals(_itemTypeCd.Trim(), itemType, StringComparison.OrdinalIgnoreCase)
+        End Function
+
+        ''' <summary>
+        ''' True while the item is with the participant: not returned, or returned only on a date
+        ''' still to come.
+        ''' </summary>
+        Public ReadOnly Property IsOut() As Boolean
+            Get
+                Return Not _returnDt.HasValue OrElse _returnDt.Value > DateTimeOffset.Now
+            End Get
+        End Property
+
     End Class
 
 End Namespace
