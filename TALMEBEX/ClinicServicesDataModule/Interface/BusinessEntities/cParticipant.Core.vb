@@ -1,5 +1,3 @@
-Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
-
 Namespace ClinicServicesDataModule.Interface.BusinessEntities
 
     ''' <summary>
@@ -16,7 +14,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Public Const NotBreastfeedingType As String = "N"
 
         Public Const ActiveStatus As String = "A"
-        Public Const PendingStatus As String = "P"
         Public Const TerminatedStatus As String = "T"
         Public Const DisqualifiedStatus As String = "D"
 
