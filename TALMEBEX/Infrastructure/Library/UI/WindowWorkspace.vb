@@ -13,11 +13,11 @@ Namespace Infrastructure.Library.UI
 
         Private _canClose As Boolean = True
 
-        Private ReadOnly _windows As New Dictionary(Of Control, Form)
+        Private ReadOnly _windows As New Dictionary(Of System.Windows.Forms.Control, Form)
         Private ReadOnly _partGone As New HashSet(Of Form)
 
         Public Sub Show(ByVal smartPart As Object, ByVal smartPartInfo As ISmartPartInfo) Implements IWorkspace.Show
-            Dim part As Control = CType(smartPart, Control)
+            Dim part As System.Windows.Forms.Control = CType(smartPart, System.Windows.Forms.Control)
             Dim info As WindowSmartPartInfo = TryCast(smartPartInfo, WindowSmartPartInfo)
             Dim window As New Form
             window.Text = If(smartPartInfo Is Nothing, String.Empty, smartPartInfo.Title)
@@ -44,7 +44,7 @@ Namespace Infrastructure.Library.UI
         End Sub
 
         Public Sub Close(ByVal smartPart As Object) Implements IWorkspace.Close
-            Dim part As Control = TryCast(smartPart, Control)
+            Dim part As System.Windows.Forms.Control = TryCast(smartPart, System.Windows.Forms.Control)
             Dim window As Form = Nothing
             If part IsNot Nothing AndAlso _windows.TryGetValue(part, window) Then
                 window.Close()
@@ -72,7 +72,7 @@ Namespace Infrastructure.Library.UI
         ''' </summary>
         Private Sub WindowClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
             Dim window As Form = CType(sender, Form)
-            For Each pair As KeyValuePair(Of Control, Form) In _windows.Where(Function(p) p.Value Is window).ToList()
+            For Each pair As KeyValuePair(Of System.Windows.Forms.Control, Form) In _windows.Where(Function(p) p.Value Is window).ToList()
                 RemoveHandler pair.Key.Disposed, AddressOf PartDisposed
                 window.Controls.Remove(pair.Key)
                 _windows.Remove(pair.Key)
@@ -85,7 +85,7 @@ Namespace Infrastructure.Library.UI
 
         Private Sub PartDisposed(ByVal sender As Object, ByVal e As EventArgs)
             Dim window As Form = Nothing
-            If _windows.TryGetValue(CType(sender, Control), window) Then
+            If _windows.TryGetValue(CType(sender, System.Windows.Forms.Control), window) Then
                 _partGone.Add(window)
                 window.Close()
             End If
