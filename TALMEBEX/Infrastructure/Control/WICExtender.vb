@@ -17,7 +17,10 @@ Namespace Infrastructure.Control
 
         Private Class Settings
             Public Required As Boolean
+            ''' <summary>Whether the "*" of the mark is in the text.</summary>
             Public Marked As Boolean
+            ''' <summary>Whether the text shows in the mark's red; NormalForeColor holds the colour before.</summary>
+            Public Coloured As Boolean
             Public NormalForeColor As Color
             Public NeverResize As Boolean
             Public Toggle As Boolean
@@ -92,21 +95,25 @@ Namespace Infrastructure.Control
         Private Sub ApplyMark(ByVal target As WinControl, ByVal entry As Settings)
             Dim text As String = If(target.Text, String.Empty)
             Dim wanted As String = text
-            If entry.Required AndAlso Not entry.Marked Then
-                If Not text.StartsWith("*", StringComparison.Ordinal) Then
+            If entry.Required Then
+                If Not entry.Marked AndAlso Not text.StartsWith("*", StringComparison.Ordinal) Then
                     wanted = "*" & text
                 End If
-                entry.NormalForeColor = target.ForeColor
                 entry.Marked = True
-            ElseIf Not entry.Required AndAlso entry.Marked Then
-                If text.StartsWith("*", StringComparison.Ordinal) Then
+                If Not entry.Coloured Then
+                    entry.NormalForeColor = target.ForeColor
+                    entry.Coloured = True
+                End If
+                target.ForeColor = Color.Red
+            Else
+                If entry.Marked AndAlso text.StartsWith("*", StringComparison.Ordinal) Then
                     wanted = text.Substring(1)
                 End If
                 entry.Marked = False
-                target.ForeColor = entry.NormalForeColor
-            End If
-            If entry.Marked Then
-                target.ForeColor = Color.Red
+                If entry.Coloured Then
+                    target.ForeColor = entry.NormalForeColor
+                    entry.Coloured = False
+                End If
             End If
             If wanted = text Then
                 Return
