@@ -2,10 +2,10 @@ Namespace Infrastructure.Interface.BusinessEntities
 
     ''' <summary>
     ''' The application settings of the signed-on staff member, as the login service hands them
-    ''' out. (Minimal version: the pop-up module reads no setting of it.)
+    ''' out. The pop-up module only passes the object on and reads none of its values, so it
+    ''' carries none here.
     ''' </summary>
     Public Class cUserApplicationSettings
-
     End Class
 
 End Namespace
