@@ -103,6 +103,68 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' The date the record was taken, as MM/dd/yyyy; an empty string while it has none.
+        ''' </summary>
+        Public ReadOnly Property RecordedDtString() As String
+            Get
+                If _recordedDt = Nothing Then
+                    Return String.Empty
+                End If
+                Return _recordedDt.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The date the measurement counts from: the collected date, else the recorded date.
+        ''' </summary>
+        Friend ReadOnly Property MeasuredOn() As Date
+            Get
+                If _collectedDt.HasValue Then
+                    Return _collectedDt.Value.Date
+                End If
+                Return _recordedDt.Date
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' A measurement written as whole units and a fraction, to the precision it is taken at:
+        ''' a height or length (isWeight False) to the eighth of an inch, "30 3/8"; a weight to the
+        ''' quarter pound, "150 1/4"; an infant's weight (isInfant True) in pounds and ounces, the
+        ''' ounces as sixteenths and not reduced, "7 8/16" for 7 lb 8 oz. The value is rounded to
+        ''' the nearest step (halves away from zero); a whole result has no fraction, "30".
+        ''' </summary>
+        Public Function ConvertDecimaltoFraction(ByVal isWeight As Boolean, ByVal value As Decimal, ByVal isInfant As Boolean) As String
+            Dim denominator As Integer
+            Dim reduce As Boolean = True
+            If Not isWeight Then
+                denominator = 8
+            ElseIf isInfant Then
+                denominator = 16
+                reduce = False
+            Else
+                denominator = 4
+            End If
+            Dim steps As Decimal = Math.Round(Math.Abs(value) * denominator, MidpointRounding.AwayFromZero)
+            Dim whole As Decimal = Decimal.Truncate(steps / denominator)
+            Dim numerator As Integer = CInt(steps - whole * denominator)
+            Dim sign As String = If(value < 0D AndAlso steps > 0D, "-", String.Empty)
+            If numerator = 0 Then
+                Return sign & whole.ToString("0", Globalization.CultureInfo.InvariantCulture)
+            End If
+            If reduce Then
+                Do While numerator Mod 2 = 0
+                    numerator \= 2
+                    denominator \= 2
+                Loop
+            End If
+            Dim fraction As String = numerator.ToString() & "/" & denominator.ToString()
+            If whole = 0D Then
+                Return sign & fraction
+            End If
+            Return sign & whole.ToString("0", Globalization.CultureInfo.InvariantCulture) & " " & fraction
+        End Function
+
     End Class
 
 End Namespace

@@ -117,6 +117,16 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' True for the education of the current visit: recorded today (the date of RecordedDt in
+        ''' its own offset is the machine's date). Earlier education is history and is not copied.
+        ''' </summary>
+        Public ReadOnly Property Current() As Boolean
+            Get
+                Return _recordedDt.Date = Date.Today
+            End Get
+        End Property
+
     End Class
 
 End Namespace

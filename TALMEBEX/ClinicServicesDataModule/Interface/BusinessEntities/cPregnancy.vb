@@ -145,6 +145,125 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' Days from the first day of the last menstrual period to the expected delivery date.
+        ''' </summary>
+        Public Const FullTermDays As Integer = 280
+
+        ''' <summary>
+        ''' The expected delivery date: the date of ExpectedDeliveryDt, else ExpectedDeliveryDtDate,
+        ''' else 280 days after the last menstrual period; Nothing when none is known.
+        ''' </summary>
+        Public ReadOnly Property ExpectedDeliveryDate() As Date?
+            Get
+                Dim expected As Date? = DayOf(_expectedDeliveryDt, _expectedDeliveryDtDate)
+                If expected.HasValue Then
+                    Return expected
+                End If
+                Dim lastPeriod As Date? = DayOf(_lastMenstrualPeriod, _lastMenstrualPeriodDate)
+                If lastPeriod.HasValue Then
+                    Return lastPeriod.Value.AddDays(FullTermDays)
+                End If
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The day gestation is counted from: the first day of the last menstrual period
+        ''' (LastMenstrualPeriod, else LastMenstrualPeriodDate), else 280 days before the expected
+        ''' delivery date; Nothing when neither is known.
+        ''' </summary>
+        Public ReadOnly Property PregnancyStartDate() As Date?
+            Get
+                Dim lastPeriod As Date? = DayOf(_lastMenstrualPeriod, _lastMenstrualPeriodDate)
+                If lastPeriod.HasValue Then
+                    Return lastPeriod
+                End If
+                Dim expected As Date? = DayOf(_expectedDeliveryDt, _expectedDeliveryDtDate)
+                If expected.HasValue Then
+                    Return expected.Value.AddDays(-FullTermDays)
+                End If
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The day of delivery (ActualDeliveryDt, else ActualDeliveryDtDate); Nothing while the
+        ''' pregnancy has not ended.
+        ''' </summary>
+        Public ReadOnly Property DeliveryDate() As Date?
+            Get
+                Return DayOf(_actualDeliveryDt, _actualDeliveryDtDate)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Weeks of gestation on asOf (or on the delivery date when the pregnancy ended before
+        ''' asOf), held as whole weeks plus the remaining days in tenths: 24 weeks 3 days is 24.3.
+        ''' Nothing when the start is unknown or asOf is before it.
+        ''' </summary>
+        Public Function WeeksGestation(ByVal asOf As Date) As Decimal?
+            Dim start As Date? = PregnancyStartDate
+            If Not start.HasValue Then
+                Return Nothing
+            End If
+            Dim until As Date = asOf.Date
+            Dim delivered As Date? = DeliveryDate
+            If delivered.HasValue AndAlso delivered.Value < until Then
+                until = delivered.Value
+            End If
+            If until < start.Value Then
+                Return Nothing
+            End If
+            Return ToWeeksGestation((until - start.Value).Days)
+        End Function
+
+        ''' <summary>
+        ''' A count of days as weeks plus the remaining days in tenths: 171 days is 24.3.
+        ''' </summary>
+        Public Shared Function ToWeeksGestation(ByVal days As Integer) As Decimal
+            Return CDec(days \ 7) + CDec(days Mod 7) / 10D
+        End Function
+
+        ''' <summary>
+        ''' The number of days a weeks-gestation value (weeks plus days in tenths) stands for:
+        ''' 24.3 is 171 days.
+        ''' </summary>
+        Public Shared Function GestationDays(ByVal weeksGestation As Decimal) As Integer
+            Dim weeks As Integer = CInt(Decimal.Truncate(weeksGestation))
+            Dim days As Integer = CInt(Decimal.Round((weeksGestation - weeks) * 10D, MidpointRounding.AwayFromZero))
+            Return weeks * 7 + days
+        End Function
+
+        ''' <summary>
+        ''' A weeks-gestation value written as weeks and sevenths, "24 3/7"; an empty string for
+        ''' Nothing.
+        ''' </summary>
+        Public Shared Function FormatWeeksGestation(ByVal weeksGestation As Decimal?) As String
+            If Not weeksGestation.HasValue Then
+                Return String.Empty
+            End If
+            Dim days As Integer = GestationDays(weeksGestation.Value)
+            Return (days \ 7).ToString() & " " & (days Mod 7).ToString() & "/7"
+        End Function
+
+        ''' <summary>
+        ''' True when the infants born of this pregnancy include the family member memberID.
+        ''' </summary>
+        Public Function HasInfant(ByVal memberID As Guid) As Boolean
+            Return _cInfantBornList.Any(Function(infant) infant.FmemId = memberID)
+        End Function
+
+        Private Shared Function DayOf(ByVal value As DateTimeOffset?, ByVal dateOnly As Date?) As Date?
+            If value.HasValue Then
+                Return value.Value.Date
+            End If
+            If dateOnly.HasValue Then
+                Return dateOnly.Value.Date
+            End If
+            Return Nothing
+        End Function
+
     End Class
 
 End Namespace

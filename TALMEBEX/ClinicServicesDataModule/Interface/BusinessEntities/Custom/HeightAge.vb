@@ -4,44 +4,13 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities.Custom
     ''' The length- or stature-for-age percentile of a measurement (AnthroID).
     ''' </summary>
     Public Class HeightAge
-        Inherits BusinessEntityBase
-
-        Private _anthroID As Guid
-        Private _collectedDt As DateTimeOffset?
-        Private _unadjustedPercentile As Decimal?
+        Inherits GrowthPercentile
 
         ''' <summary>
         ''' A record as loaded.
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property AnthroID() As Guid
-            Get
-                Return _anthroID
-            End Get
-            Set(ByVal value As Guid)
-                _anthroID = value
-            End Set
-        End Property
-
-        Public Property CollectedDt() As DateTimeOffset?
-            Get
-                Return _collectedDt
-            End Get
-            Set(ByVal value As DateTimeOffset?)
-                _collectedDt = value
-            End Set
-        End Property
-
-        Public Property UnadjustedPercentile() As Decimal?
-            Get
-                Return _unadjustedPercentile
-            End Get
-            Set(ByVal value As Decimal?)
-                _unadjustedPercentile = value
-            End Set
-        End Property
 
     End Class
 
