@@ -80,7 +80,7 @@ Public Class ChooseFamilyIDPresenter
         ' is sent in one call.
         Me._rosterEntity.cClinicRosterFamilyDeletedList.Add(family)
         Me._rosterEntity.cClinicRosterFamilyList.Remove(family)
-        result = (Me._clinicService.SaveRosterFamilyIds(Me._datamodule.CurrentFamilyClinicID, Me._translator.Translate(Of Services.ClinicServices.BusinessObjects.FamilyRosterDatasetEntity)(Me._rosterEntity)) IsNot Nothing)
+        result = (Me._clinicService.SaveRosterFamilyIds(Me._datamodule.CurrentFamilyClinicID, Me._translator.Translate(Of TALMEBEX.Services.ClinicServices.BusinessObjects.FamilyRosterDatasetEntity)(Me._rosterEntity)) IsNot Nothing)
 
         Return result
     End Function

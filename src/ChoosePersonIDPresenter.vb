@@ -76,7 +76,7 @@ Public Class ChoosePersonIDPresenter
         Me._rosterEntity.cClinicRosterMemberDeletedList.Add(member)
         Me._rosterEntity.cClinicRosterMemberList.Remove(member)
 
-        result = (Me._clinicService.SaveRosterMemberIds(Me._datamodule.CurrentFamilyClinicID, Me._translator.Translate(Of Services.ClinicServices.BusinessObjects.MemberRosterDatasetEntity)(Me._rosterEntity)) IsNot Nothing)
+        result = (Me._clinicService.SaveRosterMemberIds(Me._datamodule.CurrentFamilyClinicID, Me._translator.Translate(Of TALMEBEX.Services.ClinicServices.BusinessObjects.MemberRosterDatasetEntity)(Me._rosterEntity)) IsNot Nothing)
 
         Return result
     End Function

@@ -40,7 +40,7 @@ Public Class DualParticipantSearch
         ' Requires the family member to have at least one participant. The form binds to the first
         ' one.
         Me.bsParticipant.DataSource = Me._presenter.FamilyMember.cParticipantList(0)
-        _presenter.Validate(True)
+        _presenter.Validate(True, 0)
         With grdSearchResults
             ' Column 4 is the endorser column, whose blank header is filled from the presenter.
             ' Reordering the columns breaks this.

@@ -147,7 +147,7 @@ Public Class ParticipantCategory
 
     Private Sub CParticipantTypeListBindingSource_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles CParticipantTypeListBindingSource.ListChanged
 
-        SetStatusBarError("")
+        IParticipantCategory_SetStatusBarError("")
         ' ListChanged can fire during InitializeComponent, before the presenter is set.
         If _presenter IsNot Nothing Then
             If e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged Then
