@@ -329,9 +329,14 @@ Namespace Microsoft.Practices.CompositeUI
             Return item
         End Function
 
+        ''' <summary>
+        ''' Removes the object; a value (a boxed number or date, copied on each read) is found by
+        ''' equality.
+        ''' </summary>
         Public Sub Remove(ByVal item As TItem)
             For index As Integer = 0 To _items.Count - 1
-                If Object.ReferenceEquals(_items(index).Value, item) Then
+                Dim held As TItem = _items(index).Value
+                If Object.ReferenceEquals(held, item) OrElse (held IsNot Nothing AndAlso held.GetType().IsValueType AndAlso held.Equals(item)) Then
                     _items.RemoveAt(index)
                     Builder.TearDown(item, _owner)
                     Return

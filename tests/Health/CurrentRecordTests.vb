@@ -53,12 +53,6 @@ Namespace Health
             Assert.Equal("Yes", participant.IsHighRiskYesNo)
         End Sub
 
-        <Fact>
-        Public Sub OnlyTodaysEducationIsCurrent()
-            Assert.True(New cCompletedNtrEd(True, Guid.NewGuid()).Current)
-            Assert.False(New cCompletedNtrEd With {.RecordedDt = DateTimeOffset.Now.AddDays(-1)}.Current)
-        End Sub
-
     End Class
 
 End Namespace

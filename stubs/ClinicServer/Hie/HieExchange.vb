@@ -247,20 +247,11 @@ Namespace Hie
         End Sub
 
         ''' <summary>
-        ''' Puts the value under the key. An object already there is taken out first; a value
-        ''' (the kind, a date) cannot be taken out of the work item's items again, since each read
-        ''' of it gives a copy, so an equal one is left in place and a different one is refused.
+        ''' Puts the value under the key, in place of what is there.
         ''' </summary>
         Private Shared Sub Replace(ByVal items As ManagedObjectCollection(Of Object), ByVal key As String, ByVal value As Object)
             If items.Contains(key) Then
-                Dim existing As Object = items(key)
-                If Object.Equals(existing, value) Then
-                    Return
-                End If
-                If existing IsNot Nothing AndAlso existing.GetType().IsValueType Then
-                    Throw New InvalidOperationException("The work item already holds " & key & " = " & existing.ToString() & "; HIE records of another kind or date go into a new root work item.")
-                End If
-                items.Remove(existing)
+                items.Remove(items(key))
             End If
             items.Add(value, key)
         End Sub

@@ -14,6 +14,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _lA_ID As Guid
         Private _highRiskFollowUpIn As Boolean
         Private _refusedIn As Boolean
+        Private _current As Boolean
         Private _cParticipantCounselingPointList As New ClientList(Of cParticipantCounselingPoint)
         Private _cParticipantCounselingPointDeletedList As New ClientList(Of cParticipantCounselingPoint)
         Private _cParticipantPamphletList As New ClientList(Of cParticipantPamphlet)
@@ -33,6 +34,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             _part_ID = participantID
             If isNew Then
                 _recordedDt = DateTimeOffset.Now
+                _current = True
             End If
         End Sub
 
@@ -118,13 +120,16 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         End Property
 
         ''' <summary>
-        ''' True for the education of the current visit: recorded today (the date of RecordedDt in
-        ''' its own offset is the machine's date). Earlier education is history and is not copied.
+        ''' Marks the education of the current visit, which the copy takes; earlier education is
+        ''' history. A new record is of the current visit.
         ''' </summary>
-        Public ReadOnly Property Current() As Boolean
+        Public Property Current() As Boolean
             Get
-                Return _recordedDt.Date = Date.Today
+                Return _current
             End Get
+            Set(ByVal value As Boolean)
+                _current = value
+            End Set
         End Property
 
     End Class

@@ -117,26 +117,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         End Property
 
         ''' <summary>
-        ''' The newest care plan (being entered, else the latest RecordedDt); Nothing when there
-        ''' is none.
-        ''' </summary>
-        Public ReadOnly Property LatestParticipantCarePlan() As cParticipantCarePlan
-            Get
-                Return RecordOrder.Newest(cParticipantCarePlanList, Function(record) record.RecordedDt)
-            End Get
-        End Property
-
-        ''' <summary>
-        ''' The newest completed nutrition education (being entered, else the latest RecordedDt);
-        ''' Nothing when there is none.
-        ''' </summary>
-        Public ReadOnly Property LatestCompletedNtrEd() As cCompletedNtrEd
-            Get
-                Return RecordOrder.Newest(cCompletedNtrEdList, Function(record) record.RecordedDt)
-            End Get
-        End Property
-
-        ''' <summary>
         ''' "Yes" when a risk of the current risk assessment was a high risk when assessed, else
         ''' "No" (also with no risk assessment).
         ''' </summary>
