@@ -23,6 +23,7 @@ Namespace Infrastructure.Layout
             Me.barBaseStatus.Items.Add(Me.lblBaseStatus)
             Me.barBaseStatus.SizingGrip = False
             Me.barBaseStatus.Dock = DockStyle.Bottom
+            Me.barBaseStatus.Name = "barBaseStatus"
             Me.lblModifiedUser.AutoSize = True
             Me.lblModifiedUser.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left
             Me.lblModifiedDate.AutoSize = True
