@@ -32,7 +32,9 @@ Public NotInheritable Class Dialogs
             Function(window) AnswerButton(window, answer) IsNot Nothing, _
             Sub(window)
                 If check IsNot Nothing Then
-                    check(String.Join(" ", AllControls(window).OfType(Of Label)().Select(Function(l) l.Text)) & " " & window.Text)
+                    ' Mono draws a message box's text itself and keeps it in msgbox_text.
+                    Dim text As FieldInfo = window.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                    check(window.Text & " " & If(text Is Nothing, String.Empty, CStr(text.GetValue(window))))
                 End If
                 AnswerButton(window, answer).PerformClick()
             End Sub))
