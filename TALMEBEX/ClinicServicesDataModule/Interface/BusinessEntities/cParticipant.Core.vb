@@ -72,6 +72,19 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         End Property
 
         ''' <summary>
+        ''' The member's middle name, as the dual participant search shows it; Nothing until the
+        ''' record is linked to its member.
+        ''' </summary>
+        Public ReadOnly Property MiddleName() As String
+            Get
+                If _familyMember Is Nothing Then
+                    Return Nothing
+                End If
+                Return _familyMember.MiddleName
+            End Get
+        End Property
+
+        ''' <summary>
         ''' The member's birth date (as entered, else as stored); Nothing when unknown.
         ''' </summary>
         Public ReadOnly Property BirthDtDate() As Date?

@@ -31,6 +31,9 @@ Namespace Infrastructure.Library.UI
             part.Dock = DockStyle.Fill
             window.Controls.Add(part)
             part.Show()
+            ' A smart part that is a form is one of the open forms, which ShowDialog disables while
+            ' the dialog is up; the part is enabled again once its window loads.
+            AddHandler window.Load, Sub(sender As Object, e As EventArgs) part.Enabled = True
             _windows(part) = window
             AddHandler part.Disposed, AddressOf PartDisposed
             AddHandler window.FormClosing, AddressOf WindowClosing
