@@ -45,10 +45,12 @@ Public NotInheritable Class Program
     End Function
 
     ''' <summary>
-    ''' The root work item as the host application makes it: the "ModalWindows" workspace that the
-    ''' pop-ups open in, and the work item started.
+    ''' The root work item as the host application makes it, on Windows Forms data binding as the
+    ''' dialogs expect it: the "ModalWindows" workspace that the pop-ups open in, and the work item
+    ''' started.
     ''' </summary>
     Public Shared Function CreateRootWorkItem() As WorkItem
+        MonoBinding.Apply()
         Dim root As New WorkItem
         root.Workspaces.Add(New WindowWorkspace, "ModalWindows")
         root.Run()

@@ -1,0 +1,82 @@
+Imports System.ComponentModel
+Imports System.Reflection
+Imports HarmonyLib
+
+''' <summary>
+''' Mono's Windows Forms data binding differs from the .NET Framework's in three ways that the
+''' dialogs' designer code relies on; the host corrects them once, before any dialog is built:
+''' a Type given as a binding source's DataSource stands for a list of that type (and its list
+''' members for lists of their items); a binding
+''' source keeps its DataMember while it is being initialized (BeginInit to EndInit), until its
+''' parent source is set; and a currency manager whose list has items is on its first item before
+''' the list's listeners see it.
+''' </summary>
+Friend NotInheritable Class MonoBinding
+
+    Private Const Members As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+    Private Shared _applied As Boolean
+
+    Private Sub New()
+    End Sub
+
+    Public Shared Sub Apply()
+        If _applied OrElse Type.GetType("Mono.Runtime") Is Nothing Then
+            Return
+        End If
+        _applied = True
+        Dim patcher As New Harmony("TALMEBEX.Shell.MonoBinding")
+        patcher.Patch(GetType(ListBindingHelper).GetMethod("GetListItemProperties", New Type() {GetType(Object), GetType(PropertyDescriptor())}), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("TypeListsItsProperties")))
+        patcher.Patch(GetType(ListBindingHelper).GetMethod("GetList", New Type() {GetType(Object), GetType(String)}), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("TypeMemberListsItsItemType")))
+        patcher.Patch(GetType(BindingSource).GetMethod("ResetDataMemberIfInvalid", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("KeepMemberWhileInitializing")))
+        patcher.Patch(GetType(CurrencyManager).GetMethod("ListChangedHandler", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("OnFirstItem")))
+    End Sub
+
+    Public Shared Function TypeListsItsProperties(ByVal list As Object, ByVal listAccessors As PropertyDescriptor(), ByRef __result As PropertyDescriptorCollection) As Boolean
+        Dim itemType As Type = TryCast(list, Type)
+        If itemType Is Nothing OrElse (listAccessors IsNot Nothing AndAlso listAccessors.Length > 0) Then
+            Return True
+        End If
+        __result = TypeDescriptor.GetProperties(itemType)
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The list a Type's member gives is a list of that member's items: the item type stands for it.
+    ''' A member that the source's items do not have (yet, while a chain of sources initializes)
+    ''' gives an empty list of objects.
+    ''' </summary>
+    Public Shared Function TypeMemberListsItsItemType(ByVal dataSource As Object, ByVal dataMember As String, ByRef __result As Object) As Boolean
+        If dataSource Is Nothing OrElse String.IsNullOrEmpty(dataMember) Then
+            Return True
+        End If
+        Dim member As PropertyDescriptor = ListBindingHelper.GetListItemProperties(dataSource).Find(dataMember, True)
+        Dim sourceType As Type = TryCast(dataSource, Type)
+        If member IsNot Nothing AndAlso sourceType Is Nothing Then
+            Return True
+        End If
+        If member Is Nothing Then
+            __result = GetType(Object)
+            Return False
+        End If
+        Dim memberType As Type = member.PropertyType
+        Dim itemList As Type = memberType.GetInterfaces().FirstOrDefault(Function(i) i.IsGenericType AndAlso i.GetGenericTypeDefinition() Is GetType(IList(Of )))
+        __result = If(itemList Is Nothing, memberType, itemList.GetGenericArguments()(0))
+        Return False
+    End Function
+
+    Public Shared Function KeepMemberWhileInitializing(ByVal __instance As BindingSource) As Boolean
+        Return CBool(GetType(BindingSource).GetField("is_initialized", Members).GetValue(__instance))
+    End Function
+
+    Public Shared Sub OnFirstItem(ByVal __instance As CurrencyManager)
+        Dim position As FieldInfo = GetType(CurrencyManager).GetField("listposition", Members)
+        If __instance.Count > 0 AndAlso CInt(position.GetValue(__instance)) < 0 Then
+            position.SetValue(__instance, 0)
+        End If
+    End Sub
+
+End Class
