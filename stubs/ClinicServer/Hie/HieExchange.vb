@@ -19,10 +19,11 @@ Namespace Hie
         Private ReadOnly _dataFolder As String
 
         ''' <summary>
-        ''' The exchange over the data/hie folder beside this assembly.
+        ''' The exchange over the data/hie folder beside this assembly where it was built (its code
+        ''' base, not the shadow copy a test runner loads).
         ''' </summary>
         Public Sub New()
-            Me.New(Path.Combine(Path.GetDirectoryName(GetType(HieExchange).Assembly.Location), "data", "hie"))
+            Me.New(Path.Combine(Path.GetDirectoryName(New Uri(GetType(HieExchange).Assembly.CodeBase).LocalPath), "data", "hie"))
         End Sub
 
         Public Sub New(ByVal dataFolder As String)
