@@ -127,12 +127,12 @@ Public Class CopyCompletedFamilyNtrnEduPresenter
     Public Sub CopyCompletedNtrEdus(ByVal selectedList As ClientList(Of cParticipant))
         Dim ptList As New List(Of cNutritionEducationTopicReadOnly)
         Dim pstList As New List(Of cNutritionEducationSubTopicReadOnly)
-        Dim pamphlets As New List(Of cNutritionEducationPamphletReadOnly)
         Dim cpts As New List(Of cNutritionEducationCounselingPointReadOnly)
 
         Dim cNtrEd As cCompletedNtrEd
 
         For Each f As cParticipant In selectedList
+            Dim pamphlets As New List(Of cNutritionEducationPamphletReadOnly)
             If f.CurrentParticipantType IsNot Nothing Then
                 ' Goes through the default property, so this list is empty when the data module's
                 ' current participant has no type, even if f has one.

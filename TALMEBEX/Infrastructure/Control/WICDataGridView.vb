@@ -18,6 +18,7 @@ Namespace Infrastructure.Control
         Private _canAdd As Boolean = True
         Private _canEdit As Boolean = True
         Private _canDelete As Boolean = True
+        Private _movingCurrentCell As Boolean
 
         ''' <summary>
         ''' The screen's button that adds a row; the grid turns it on and off with RowValid and the
@@ -152,6 +153,29 @@ Namespace Infrastructure.Control
                 _removeRowButton.Enabled = False
             End If
         End Sub
+
+        ''' <summary>
+        ''' EditOnEnter puts a cell into editing when it becomes current while the user is on the
+        ''' grid (as on the .NET Framework), not when binding makes the first cell current before
+        ''' the screen shows (as Mono's grid does): an edit begun then would hold the cell's value
+        ''' from before the screen set its rows (a check box ticked after binding shows unticked)
+        ''' and write that value back when it ends.
+        ''' </summary>
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            _movingCurrentCell = True
+            Try
+                Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            Finally
+                _movingCurrentCell = False
+            End Try
+        End Function
+
+        Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+            If _movingCurrentCell AndAlso Not ContainsFocus Then
+                Return False
+            End If
+            Return MyBase.BeginEdit(selectAll)
+        End Function
 
         Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
             MyBase.OnCellBeginEdit(e)
