@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Reflection
 Imports Microsoft.Practices.CompositeUI
-Imports Microsoft.Practices.CompositeUI.EventBroker
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Serialization
 Imports TALMEBEX.ClinicServer.Backend
@@ -122,7 +121,7 @@ Public NotInheritable Class Program
             Case "Show HIE Data"
                 PutHIERecords(root, data.CurrentParticipant, ParseHIEType(further))
         End Select
-        root.EventTopics(topic).Fire(Nothing, args, root, PublicationScope.Global)
+        root.EventTopics(topic).Fire(Nothing, args)
     End Sub
 
     ''' <summary>

@@ -64,7 +64,7 @@ Namespace Microsoft.Practices.CompositeUI
             Dim topics As EventTopicCollection = workItem.EventTopics
             For Each ev As EventInfo In item.GetType().GetEvents(Members)
                 For Each publication As EventPublicationAttribute In ev.GetCustomAttributes(GetType(EventPublicationAttribute), True)
-                    topics(publication.Topic).AddPublication(item, ev, workItem, publication.Scope)
+                    topics(publication.Topic).AddPublication(item, ev)
                 Next
             Next
             For Each method As MethodInfo In item.GetType().GetMethods(Members)

@@ -6,23 +6,19 @@ Imports System.Reflection
 Namespace Microsoft.Practices.CompositeUI.EventBroker
 
     ''' <summary>
-    ''' Which subscribers a publication reaches: all of them, those of the publisher's work item, or
-    ''' those of that work item and its descendants.
+    ''' Which subscribers a publication reaches; every publication of this program reaches all.
     ''' </summary>
     Public Enum PublicationScope
         [Global]
-        WorkItem
-        Descendants
     End Enum
 
     ''' <summary>
     ''' The thread a subscriber runs on. Topics are fired on the user interface thread here, so
-    ''' every option calls the subscriber on the publisher's thread.
+    ''' both options call the subscriber on the publisher's thread.
     ''' </summary>
     Public Enum ThreadOption
         Publisher
         UserInterface
-        Background
     End Enum
 
     <AttributeUsage(AttributeTargets.Event, AllowMultiple:=True)> _
@@ -30,22 +26,14 @@ Namespace Microsoft.Practices.CompositeUI.EventBroker
         Inherits Attribute
 
         Private ReadOnly _topic As String
-        Private ReadOnly _scope As PublicationScope
 
         Public Sub New(ByVal topic As String, ByVal scope As PublicationScope)
             _topic = topic
-            _scope = scope
         End Sub
 
         Public ReadOnly Property Topic() As String
             Get
                 Return _topic
-            End Get
-        End Property
-
-        Public ReadOnly Property Scope() As PublicationScope
-            Get
-                Return _scope
             End Get
         End Property
 
@@ -90,7 +78,7 @@ Namespace Microsoft.Practices.CompositeUI.EventBroker
             Get
                 Dim found As EventTopic = Nothing
                 If Not _topics.TryGetValue(topic, found) Then
-                    found = New EventTopic(topic)
+                    found = New EventTopic()
                     _topics.Add(topic, found)
                 End If
                 Return found
@@ -110,29 +98,18 @@ Namespace Microsoft.Practices.CompositeUI.EventBroker
     ''' </summary>
     Public Class EventTopic
 
-        Private ReadOnly _name As String
         Private ReadOnly _subscriptions As New List(Of Subscription)
         Private ReadOnly _publications As New List(Of Publication)
-
-        Friend Sub New(ByVal name As String)
-            _name = name
-        End Sub
-
-        Public ReadOnly Property Name() As String
-            Get
-                Return _name
-            End Get
-        End Property
 
         Friend Sub AddSubscription(ByVal subscriber As Object, ByVal method As MethodInfo, ByVal workItem As WorkItem)
             _subscriptions.Add(New Subscription With {.Subscriber = subscriber, .Method = method, .WorkItem = workItem})
         End Sub
 
         ''' <summary>
-        ''' Adds a handler to the publisher's event that fires this topic in the event's scope.
+        ''' Adds a handler to the publisher's event that fires this topic.
         ''' </summary>
-        Friend Sub AddPublication(ByVal publisher As Object, ByVal ev As EventInfo, ByVal workItem As WorkItem, ByVal scope As PublicationScope)
-            Dim publication As New Publication With {.Publisher = publisher, .Event = ev, .Topic = Me, .WorkItem = workItem, .Scope = scope}
+        Friend Sub AddPublication(ByVal publisher As Object, ByVal ev As EventInfo)
+            Dim publication As New Publication With {.Publisher = publisher, .Event = ev, .Topic = Me}
             publication.Handler = [Delegate].CreateDelegate(ev.EventHandlerType, publication, GetType(Publication).GetMethod("OnRaised"))
             ev.AddEventHandler(publisher, publication.Handler)
             _publications.Add(publication)
@@ -147,12 +124,12 @@ Namespace Microsoft.Practices.CompositeUI.EventBroker
         End Sub
 
         ''' <summary>
-        ''' Calls every subscriber in scope whose work item is running, in the order they were
-        ''' joined, with the sender and arguments given.
+        ''' Calls every subscriber whose work item is running, in the order they were joined, with
+        ''' the sender and arguments given.
         ''' </summary>
-        Public Sub Fire(ByVal sender As Object, ByVal e As EventArgs, ByVal workItem As WorkItem, ByVal scope As PublicationScope)
+        Public Sub Fire(ByVal sender As Object, ByVal e As EventArgs)
             For Each subscription As Subscription In _subscriptions.ToList()
-                If subscription.WorkItem.IsRunning AndAlso InScope(subscription.WorkItem, workItem, scope) Then
+                If subscription.WorkItem.IsRunning Then
                     Try
                         subscription.Method.Invoke(subscription.Subscriber, New Object() {sender, e})
                     Catch ex As TargetInvocationException
@@ -161,24 +138,6 @@ Namespace Microsoft.Practices.CompositeUI.EventBroker
                 End If
             Next
         End Sub
-
-        Private Shared Function InScope(ByVal subscriberItem As WorkItem, ByVal publisherItem As WorkItem, ByVal scope As PublicationScope) As Boolean
-            Select Case scope
-                Case PublicationScope.WorkItem
-                    Return subscriberItem Is publisherItem
-                Case PublicationScope.Descendants
-                    Dim current As WorkItem = subscriberItem
-                    While current IsNot Nothing
-                        If current Is publisherItem Then
-                            Return True
-                        End If
-                        current = current.Parent
-                    End While
-                    Return False
-                Case Else
-                    Return True
-            End Select
-        End Function
 
         Private Class Subscription
             Public Subscriber As Object
@@ -190,12 +149,10 @@ Namespace Microsoft.Practices.CompositeUI.EventBroker
             Public Publisher As Object
             Public [Event] As EventInfo
             Public Topic As EventTopic
-            Public WorkItem As WorkItem
-            Public Scope As PublicationScope
             Public Handler As [Delegate]
 
             Public Sub OnRaised(ByVal sender As Object, ByVal e As EventArgs)
-                Topic.Fire(sender, e, WorkItem, Scope)
+                Topic.Fire(sender, e)
             End Sub
         End Class
 

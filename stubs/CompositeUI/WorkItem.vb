@@ -28,7 +28,6 @@ Namespace Microsoft.Practices.CompositeUI
     ''' work items, its workspaces and its state.
     ''' </summary>
     Public Class WorkItem
-        Implements IDisposable
 
         Private _parent As WorkItem
         Private ReadOnly _services As ServiceCollection
@@ -118,8 +117,8 @@ Namespace Microsoft.Practices.CompositeUI
         End Property
 
         ''' <summary>
-        ''' True from Run until the work item is disposed. The event broker delivers topics only to
-        ''' subscribers in running work items.
+        ''' True from Run on. The event broker delivers topics only to subscribers in running work
+        ''' items.
         ''' </summary>
         Public ReadOnly Property IsRunning() As Boolean
             Get
@@ -139,20 +138,6 @@ Namespace Microsoft.Practices.CompositeUI
         ''' Called by the builder once the work item is in its parent.
         ''' </summary>
         Protected Friend Overridable Sub OnBuiltUp()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _running = False
-            For Each item As Object In _smartParts.ToArray()
-                _smartParts.Remove(item)
-            Next
-            For Each item As Object In _items.ToArray()
-                _items.Remove(item)
-            Next
-            For Each child As WorkItem In _workItems.ToArray()
-                _workItems.Remove(child)
-                child.Dispose()
-            Next
         End Sub
 
     End Class
@@ -233,10 +218,6 @@ Namespace Microsoft.Practices.CompositeUI
             Add(GetType(TService), service)
         End Sub
 
-        Public Function AddNew(Of TService)() As TService
-            Return AddNew(Of TService, TService)()
-        End Function
-
         Public Function AddNew(Of TService, TRegisterAs)() As TService
             Dim service As Object = Builder.Build(GetType(TService), _owner)
             Add(GetType(TRegisterAs), service)
@@ -285,12 +266,6 @@ Namespace Microsoft.Practices.CompositeUI
             _owner = owner
             _inParent = inParent
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
 
         Default Public ReadOnly Property Item(ByVal id As String) As TItem
             Get
@@ -343,10 +318,6 @@ Namespace Microsoft.Practices.CompositeUI
                 End If
             Next
         End Sub
-
-        Public Function ToArray() As TItem()
-            Return _items.Select(Function(pair) pair.Value).ToArray()
-        End Function
 
         Public Function GetEnumerator() As IEnumerator(Of TItem) Implements IEnumerable(Of TItem).GetEnumerator
             Return _items.Select(Function(pair) pair.Value).ToList().GetEnumerator()

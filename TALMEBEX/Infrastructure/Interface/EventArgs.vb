@@ -34,18 +34,6 @@ Namespace Infrastructure.Interface
             _data2 = data2
         End Sub
 
-        Public ReadOnly Property Data1() As T1
-            Get
-                Return _data1
-            End Get
-        End Property
-
-        Public ReadOnly Property Data2() As T2
-            Get
-                Return _data2
-            End Get
-        End Property
-
     End Class
 
 End Namespace
