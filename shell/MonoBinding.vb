@@ -1,20 +1,24 @@
 Imports System.ComponentModel
 Imports System.Reflection
+Imports System.Runtime.CompilerServices
 Imports HarmonyLib
 
 ''' <summary>
-''' Mono's Windows Forms data binding differs from the .NET Framework's in three ways that the
+''' Mono's Windows Forms data binding differs from the .NET Framework's in five ways that the
 ''' dialogs' designer code relies on; the host corrects them once, before any dialog is built:
 ''' a Type given as a binding source's DataSource stands for a list of that type (and its list
 ''' members for lists of their items); a binding
 ''' source keeps its DataMember while it is being initialized (BeginInit to EndInit), until its
-''' parent source is set; and a currency manager whose list has items is on its first item before
-''' the list's listeners see it.
+''' parent source is set; a currency manager whose list has items is on its first item before
+''' the list's listeners see it; a binding source whose items do not report their own changes
+''' raises ItemChanged when a value of its current item is written through the item's properties
+''' (as a binding writes it); and a binding source's AddNew makes the new item the current one.
 ''' </summary>
 Friend NotInheritable Class MonoBinding
 
     Private Const Members As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
     Private Shared _applied As Boolean
+    Private Shared ReadOnly _watches As New ConditionalWeakTable(Of BindingSource, CurrentItemWatch)
 
     Private Sub New()
     End Sub
@@ -33,6 +37,10 @@ Friend NotInheritable Class MonoBinding
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("KeepMemberWhileInitializing")))
         patcher.Patch(GetType(CurrencyManager).GetMethod("ListChangedHandler", Members), _
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("OnFirstItem")))
+        patcher.Patch(GetType(BindingSource).GetMethod("OnCurrentChanged", Members), _
+                      postfix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("WatchCurrentItem")))
+        patcher.Patch(GetType(BindingSource).GetMethod("AddNew"), _
+                      postfix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("OnNewItem")))
     End Sub
 
     Public Shared Function TypeListsItsProperties(ByVal list As Object, ByVal listAccessors As PropertyDescriptor(), ByRef __result As PropertyDescriptorCollection) As Boolean
@@ -78,5 +86,65 @@ Friend NotInheritable Class MonoBinding
             position.SetValue(__instance, 0)
         End If
     End Sub
+
+    Public Shared Sub OnNewItem(ByVal __instance As BindingSource, ByVal __result As Object)
+        Dim index As Integer = __instance.IndexOf(__result)
+        If index >= 0 Then
+            __instance.Position = index
+        End If
+    End Sub
+
+    Public Shared Sub WatchCurrentItem(ByVal __instance As BindingSource)
+        _watches.GetValue(__instance, Function(source) New CurrentItemWatch(source)).Follow()
+    End Sub
+
+    ''' <summary>
+    ''' Listens to the value changes of a binding source's current item and raises ItemChanged at
+    ''' the source's position for them; follows the source to its new current item.
+    ''' </summary>
+    Private NotInheritable Class CurrentItemWatch
+
+        Private ReadOnly _source As BindingSource
+        Private _item As Object
+
+        Public Sub New(ByVal source As BindingSource)
+            _source = source
+        End Sub
+
+        Public Sub Follow()
+            Dim raisesItemChanged As IRaiseItemChangedEvents = TryCast(_source.List, IRaiseItemChangedEvents)
+            Dim current As Object = Nothing
+            If _source.Position >= 0 AndAlso _source.Position < _source.Count AndAlso _
+                    (raisesItemChanged Is Nothing OrElse Not raisesItemChanged.RaisesItemChangedEvents) Then
+                current = _source.Current
+            End If
+            If current Is _item Then
+                Return
+            End If
+            Hook(_item, False)
+            _item = current
+            Hook(_item, True)
+        End Sub
+
+        Private Sub Hook(ByVal item As Object, ByVal listen As Boolean)
+            If item Is Nothing Then
+                Return
+            End If
+            For Each prop As PropertyDescriptor In TypeDescriptor.GetProperties(item)
+                If listen Then
+                    prop.AddValueChanged(item, AddressOf ItemValueChanged)
+                Else
+                    prop.RemoveValueChanged(item, AddressOf ItemValueChanged)
+                End If
+            Next
+        End Sub
+
+        Private Sub ItemValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If sender Is _item Then
+                _source.ResetItem(_source.Position)
+            End If
+        End Sub
+
+    End Class
 
 End Class

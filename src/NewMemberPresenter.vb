@@ -113,7 +113,7 @@ Public Class NewMemberPresenter
     Public ReadOnly Property OldMemberIDLabel() As Boolean
         Get
             Dim config As Boolean = False
-            Dim par As cSystemParameter = _systemParmService.GetSystemParameter(" ClinicServices.ShowOldParticipantID")
+            Dim par As cSystemParameter = _systemParmService.GetSystemParameter("ClinicServices.ShowOldParticipantID")
             If Not (par Is Nothing) AndAlso _
       Not (String.IsNullOrEmpty(par.CharacterValue)) Then
                 If (par.CharacterValue.Trim().ToUpper = "YES") Then

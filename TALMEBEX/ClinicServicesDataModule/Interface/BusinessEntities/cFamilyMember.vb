@@ -128,6 +128,10 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
+        ''' <summary>
+        ''' The birth date as entered; BirthDt follows it (the date at midnight, offset zero, as
+        ''' dates are stored), so the member's screens read the date entered from either.
+        ''' </summary>
         <RequiredValueValidator(9001, "Date of Birth", UnlessTrue:="BirthDateOptional"), DateNotInFutureValidator(9024, "Date of Birth")>
         Public Property BirthDtDate() As Date?
             Get
@@ -135,6 +139,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As Date?)
                 _birthDtDate = value
+                _birthDt = If(value.HasValue, New DateTimeOffset(value.Value.Date, TimeSpan.Zero), CType(Nothing, DateTimeOffset?))
             End Set
         End Property
 

@@ -190,10 +190,11 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         End Function
 
         ''' <summary>
-        ''' The age today of someone born on birthDate, as an infant's age: months and days.
+        ''' The age today of someone born on birthDate, as an infant's age: months and days; an
+        ''' empty string for Date.MinValue, which an empty date field gives.
         ''' </summary>
         Public Function AgeForInfant(ByVal birthDate As Date) As String
-            Return FormatInfantAge(birthDate, Date.Today)
+            Return FormatInfantAge(If(birthDate = Date.MinValue, CType(Nothing, Date?), birthDate), Date.Today)
         End Function
 
         ''' <summary>
