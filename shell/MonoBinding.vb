@@ -3,13 +3,16 @@ Imports System.Reflection
 Imports HarmonyLib
 
 ''' <summary>
-''' Mono's Windows Forms data binding differs from the .NET Framework's in three ways that the
-''' dialogs' designer code relies on; the host corrects them once, before any dialog is built:
+''' Mono's Windows Forms data binding differs from the .NET Framework's in ways that the dialogs'
+''' designer code relies on; the host corrects them once, before any dialog is built:
 ''' a Type given as a binding source's DataSource stands for a list of that type (and its list
 ''' members for lists of their items); a binding
 ''' source keeps its DataMember while it is being initialized (BeginInit to EndInit), until its
-''' parent source is set; and a currency manager whose list has items is on its first item before
-''' the list's listeners see it.
+''' parent source is set; a currency manager whose list has items is on its first item before
+''' the list's listeners see it; a binding source whose list does not tell of changes to its
+''' items tells of a value a binding wrote into its current item (ListChanged, ItemChanged); a
+''' binding does not write back the value it is putting into its control; and a modal form that
+''' closes does not validate its controls (which would write each one back into its record).
 ''' </summary>
 Friend NotInheritable Class MonoBinding
 
@@ -33,6 +36,18 @@ Friend NotInheritable Class MonoBinding
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("KeepMemberWhileInitializing")))
         patcher.Patch(GetType(CurrencyManager).GetMethod("ListChangedHandler", Members), _
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("OnFirstItem")))
+        patcher.Patch(GetType(Binding).GetMethod("SetPropertyValue", Members), _
+                      postfix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("TellItemChanged")))
+        patcher.Patch(GetType(Binding).GetMethod("SetControlValue", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("EnterPush")), _
+                      finalizer:=New HarmonyMethod(GetType(MonoBinding).GetMethod("LeavePush")))
+        patcher.Patch(GetType(Binding).GetMethod("ControlPropertyChangedHandler", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("NoPullWhilePushing")))
+        patcher.Patch(GetType(Form).GetMethod("WmClose", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("EnterClose")), _
+                      finalizer:=New HarmonyMethod(GetType(MonoBinding).GetMethod("LeaveClose")))
+        patcher.Patch(GetType(Form).GetMethod("ValidateChildren", Type.EmptyTypes), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("NoValidationOnModalClose")))
     End Sub
 
     Public Shared Function TypeListsItsProperties(ByVal list As Object, ByVal listAccessors As PropertyDescriptor(), ByRef __result As PropertyDescriptorCollection) As Boolean
@@ -78,5 +93,74 @@ Friend NotInheritable Class MonoBinding
             position.SetValue(__instance, 0)
         End If
     End Sub
+
+    ''' <summary>
+    ''' The .NET Framework's binding source watches its current item's properties when its list
+    ''' does not raise item changes; the dialogs validate on the ItemChanged it then raises.
+    ''' </summary>
+    Public Shared Sub TellItemChanged(ByVal __instance As Binding)
+        Dim source As BindingSource = TryCast(__instance.DataSource, BindingSource)
+        If source Is Nothing OrElse __instance.BindingManagerBase Is Nothing OrElse source.Position < 0 OrElse source.Position >= source.Count Then
+            Return
+        End If
+        Dim item As Object = __instance.BindingManagerBase.Current
+        Dim written As PropertyDescriptor = TypeDescriptor.GetProperties(item).Find(__instance.BindingMemberInfo.BindingField, True)
+        Dim itemEvents As IRaiseItemChangedEvents = TryCast(source.List, IRaiseItemChangedEvents)
+        If item Is source.Current AndAlso written IsNot Nothing AndAlso Not written.IsReadOnly _
+                AndAlso (itemEvents Is Nothing OrElse Not itemEvents.RaisesItemChangedEvents) Then
+            source.ResetItem(source.Position)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The bindings putting their value into their control on this thread.
+    ''' </summary>
+    <ThreadStatic()> _
+    Private Shared _pushing As HashSet(Of Binding)
+
+    Public Shared Sub EnterPush(ByVal __instance As Binding)
+        If _pushing Is Nothing Then
+            _pushing = New HashSet(Of Binding)
+        End If
+        _pushing.Add(__instance)
+    End Sub
+
+    Public Shared Sub LeavePush(ByVal __instance As Binding)
+        _pushing.Remove(__instance)
+    End Sub
+
+    ''' <summary>
+    ''' The .NET Framework's binding takes no change of its control's property that it made itself.
+    ''' </summary>
+    Public Shared Function NoPullWhilePushing(ByVal __instance As Binding) As Boolean
+        Return _pushing Is Nothing OrElse Not _pushing.Contains(__instance)
+    End Function
+
+    ''' <summary>
+    ''' The form being closed on this thread, while its WM_CLOSE is handled.
+    ''' </summary>
+    <ThreadStatic()> _
+    Private Shared _closing As Form
+
+    Public Shared Sub EnterClose(ByVal __instance As Form, ByRef __state As Form)
+        __state = _closing
+        _closing = __instance
+    End Sub
+
+    Public Shared Sub LeaveClose(ByVal __state As Form)
+        _closing = __state
+    End Sub
+
+    ''' <summary>
+    ''' Mono validates all of a closing form's controls; the .NET Framework validates none of a
+    ''' modal form's.
+    ''' </summary>
+    Public Shared Function NoValidationOnModalClose(ByVal __instance As Form, ByRef __result As Boolean) As Boolean
+        If __instance IsNot _closing OrElse Not __instance.Modal Then
+            Return True
+        End If
+        __result = True
+        Return False
+    End Function
 
 End Class

@@ -631,11 +631,13 @@ Namespace Infrastructure.Control
             _offset = Nothing
         End Sub
 
+        ''' <summary>
+        ''' Writes a finished entry through every binding, also one whose update mode is Never: such
+        ''' a binding leaves the writing to the field (a value set in code is not written back).
+        ''' </summary>
         Private Sub WriteBindings()
             For Each item As Binding In Me.DataBindings
-                If item.DataSourceUpdateMode <> DataSourceUpdateMode.Never Then
-                    item.WriteValue()
-                End If
+                item.WriteValue()
             Next
         End Sub
 

@@ -74,7 +74,8 @@ Namespace Infrastructure.Interface.BusinessEntities
 
         Private Shared Function Matches(ByVal item As T, ByVal filter As Hashtable, ByVal ignoreCase As Boolean) As Boolean
             For Each entry As DictionaryEntry In filter
-                Dim prop As PropertyInfo = item.GetType().GetProperty(CStr(entry.Key))
+                ' Property names are Visual Basic names: "Part_Id" is the property Part_ID.
+                Dim prop As PropertyInfo = item.GetType().GetProperty(CStr(entry.Key), BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.IgnoreCase)
                 If prop Is Nothing Then
                     Return False
                 End If
