@@ -247,7 +247,7 @@ Public Class EnrollmentPresenter : Inherits Infrastructure.Interface.Presenter(O
                     ' rather than creating a second one.
                     fosterIncomeFamily.EndDt = Nothing
                     fosterIncomeFamily.EndDtDate = Nothing
-                    fosterIncomeFamily.EndDtDate = Nothing
+                    fosterIncomeFamily.EndDtAsSaved = Nothing
                 Else           'Create a new foster Income family.
                     fosterIncomeFamily = New cIncomeFamily(Data.ID)
                     ' Description holds at most 40 characters. A 45-character name keeps its

@@ -8,8 +8,7 @@ Namespace Infrastructure.Control
     ''' - SetRequired marks the label of a required field: its text starts with "*" and shows in
     '''   red (the mark stays when the text is changed later); not required, the label is as it was;
     ''' - SetNeverResize keeps a label at its size when the mark changes its text;
-    ''' - SetToggle lets a checked radio button be unchecked by clicking it again (and a click
-    '''   checks one whose AutoCheck is off);
+    ''' - SetToggle lets a checked radio button be unchecked by clicking it again;
     ''' - SetValueType, SetCanBeNegative and SetIntegerLength limit what can be typed into a text
     '''   box: the characters of an AcceptedType, no leading minus sign, at most so many digits.
     ''' </summary>
@@ -196,9 +195,6 @@ Namespace Infrastructure.Control
             entry.JustChecked = False
             If entry.Toggle AndAlso wasChecked AndAlso radio.Checked Then
                 radio.Checked = False
-            ElseIf entry.Toggle AndAlso Not radio.AutoCheck AndAlso Not radio.Checked Then
-                ' A button that does not check itself (AutoCheck off) is checked by its click.
-                radio.Checked = True
             End If
         End Sub
 
