@@ -4,15 +4,16 @@ Imports System.Runtime.CompilerServices
 Imports HarmonyLib
 
 ''' <summary>
-''' Mono's Windows Forms data binding differs from the .NET Framework's in five ways that the
-''' dialogs' designer code relies on; the host corrects them once, before any dialog is built:
+''' Mono's Windows Forms data binding differs from the .NET Framework's in ways that the dialogs'
+''' designer code relies on; the host corrects them once, before any dialog is built:
 ''' a Type given as a binding source's DataSource stands for a list of that type (and its list
 ''' members for lists of their items); a binding
 ''' source keeps its DataMember while it is being initialized (BeginInit to EndInit), until its
 ''' parent source is set; a currency manager whose list has items is on its first item before
-''' the list's listeners see it; a binding source whose items do not report their own changes
-''' raises ItemChanged when a value of its current item is written through the item's properties
-''' (as a binding writes it); and a binding source's AddNew makes the new item the current one.
+''' the list's listeners see it; a binding source's AddNew makes the new item its current one; a
+''' binding source whose list does not tell of changes to its items tells of a value a binding
+''' wrote into its current item (ListChanged, ItemChanged); a binding does not write back the value it is putting into its control; and a modal form that
+''' closes does not validate its controls (which would write each one back into its record).
 ''' </summary>
 Friend NotInheritable Class MonoBinding
 
@@ -37,10 +38,20 @@ Friend NotInheritable Class MonoBinding
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("KeepMemberWhileInitializing")))
         patcher.Patch(GetType(CurrencyManager).GetMethod("ListChangedHandler", Members), _
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("OnFirstItem")))
-        patcher.Patch(GetType(BindingSource).GetMethod("OnCurrentChanged", Members), _
-                      postfix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("WatchCurrentItem")))
         patcher.Patch(GetType(BindingSource).GetMethod("AddNew"), _
                       postfix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("OnNewItem")))
+        patcher.Patch(GetType(BindingSource).GetMethod("OnCurrentChanged", Members), _
+                      postfix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("WatchCurrentItem")))
+        patcher.Patch(GetType(Binding).GetMethod("SetControlValue", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("EnterPush")), _
+                      finalizer:=New HarmonyMethod(GetType(MonoBinding).GetMethod("LeavePush")))
+        patcher.Patch(GetType(Binding).GetMethod("ControlPropertyChangedHandler", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("NoPullWhilePushing")))
+        patcher.Patch(GetType(Form).GetMethod("WmClose", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("EnterClose")), _
+                      finalizer:=New HarmonyMethod(GetType(MonoBinding).GetMethod("LeaveClose")))
+        patcher.Patch(GetType(Form).GetMethod("ValidateChildren", Type.EmptyTypes), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("NoValidationOnModalClose")))
     End Sub
 
     Public Shared Function TypeListsItsProperties(ByVal list As Object, ByVal listAccessors As PropertyDescriptor(), ByRef __result As PropertyDescriptorCollection) As Boolean
@@ -87,6 +98,9 @@ Friend NotInheritable Class MonoBinding
         End If
     End Sub
 
+    ''' <summary>
+    ''' The .NET Framework's binding source makes the item AddNew adds its current one.
+    ''' </summary>
     Public Shared Sub OnNewItem(ByVal __instance As BindingSource, ByVal __result As Object)
         Dim index As Integer = __instance.IndexOf(__result)
         If index >= 0 Then
@@ -94,6 +108,11 @@ Friend NotInheritable Class MonoBinding
         End If
     End Sub
 
+    ''' <summary>
+    ''' The .NET Framework's binding source watches its current item's properties when its list
+    ''' does not raise item changes, and raises ItemChanged for a value written into it; the
+    ''' dialogs validate on that event.
+    ''' </summary>
     Public Shared Sub WatchCurrentItem(ByVal __instance As BindingSource)
         _watches.GetValue(__instance, Function(source) New CurrentItemWatch(source)).Follow()
     End Sub
@@ -146,5 +165,56 @@ Friend NotInheritable Class MonoBinding
         End Sub
 
     End Class
+
+    ''' <summary>
+    ''' The bindings putting their value into their control on this thread.
+    ''' </summary>
+    <ThreadStatic()> _
+    Private Shared _pushing As HashSet(Of Binding)
+
+    Public Shared Sub EnterPush(ByVal __instance As Binding)
+        If _pushing Is Nothing Then
+            _pushing = New HashSet(Of Binding)
+        End If
+        _pushing.Add(__instance)
+    End Sub
+
+    Public Shared Sub LeavePush(ByVal __instance As Binding)
+        _pushing.Remove(__instance)
+    End Sub
+
+    ''' <summary>
+    ''' The .NET Framework's binding takes no change of its control's property that it made itself.
+    ''' </summary>
+    Public Shared Function NoPullWhilePushing(ByVal __instance As Binding) As Boolean
+        Return _pushing Is Nothing OrElse Not _pushing.Contains(__instance)
+    End Function
+
+    ''' <summary>
+    ''' The form being closed on this thread, while its WM_CLOSE is handled.
+    ''' </summary>
+    <ThreadStatic()> _
+    Private Shared _closing As Form
+
+    Public Shared Sub EnterClose(ByVal __instance As Form, ByRef __state As Form)
+        __state = _closing
+        _closing = __instance
+    End Sub
+
+    Public Shared Sub LeaveClose(ByVal __state As Form)
+        _closing = __state
+    End Sub
+
+    ''' <summary>
+    ''' Mono validates all of a closing form's controls; the .NET Framework validates none of a
+    ''' modal form's.
+    ''' </summary>
+    Public Shared Function NoValidationOnModalClose(ByVal __instance As Form, ByRef __result As Boolean) As Boolean
+        If __instance IsNot _closing OrElse Not __instance.Modal Then
+            Return True
+        End If
+        __result = True
+        Return False
+    End Function
 
 End Class
