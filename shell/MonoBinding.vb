@@ -11,9 +11,11 @@ Imports HarmonyLib
 ''' source keeps its DataMember while it is being initialized (BeginInit to EndInit), until its
 ''' parent source is set; a currency manager whose list has items is on its first item before
 ''' the list's listeners see it; a binding source's AddNew makes the new item its current one; a
-''' binding source whose list does not tell of changes to its items tells of a value a binding
-''' wrote into its current item (ListChanged, ItemChanged); a binding does not write back the value it is putting into its control; and a modal form that
-''' closes does not validate its controls (which would write each one back into its record).
+''' binding source whose list does not tell of changes to its items tells of a value written
+''' into its current item through the item's properties (ListChanged, ItemChanged); a binding
+''' does not write back the value it is putting into its control; a modal form that closes does
+''' not validate its controls (which would write each one back into its record); and a form
+''' raises Shown once it has loaded, not when it is made visible.
 ''' </summary>
 Friend NotInheritable Class MonoBinding
 
@@ -52,6 +54,10 @@ Friend NotInheritable Class MonoBinding
                       finalizer:=New HarmonyMethod(GetType(MonoBinding).GetMethod("LeaveClose")))
         patcher.Patch(GetType(Form).GetMethod("ValidateChildren", Type.EmptyTypes), _
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("NoValidationOnModalClose")))
+        patcher.Patch(GetType(Form).GetMethod("SetVisibleCore", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("NoShownBeforeLoad")))
+        patcher.Patch(GetType(Form).GetMethod("OnLoadInternal", Members), _
+                      postfix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("ShownAfterLoad")))
     End Sub
 
     Public Shared Function TypeListsItsProperties(ByVal list As Object, ByVal listAccessors As PropertyDescriptor(), ByRef __result As PropertyDescriptorCollection) As Boolean
@@ -216,5 +222,28 @@ Friend NotInheritable Class MonoBinding
         __result = True
         Return False
     End Function
+
+    ''' <summary>
+    ''' Mono raises a form's Shown when the form is made visible, also before it has loaded (a
+    ''' dialog made visible before its window is created); the .NET Framework raises Shown at the
+    ''' end of Load, through the message queue, so it runs once the form is up.
+    ''' </summary>
+    Public Shared Sub NoShownBeforeLoad(ByVal __instance As Form, ByVal value As Boolean)
+        If value AndAlso Not CBool(GetType(Form).GetField("is_loaded", Members).GetValue(__instance)) Then
+            GetType(Form).GetField("shown_raised", Members).SetValue(__instance, True)
+        End If
+    End Sub
+
+    Public Shared Sub ShownAfterLoad(ByVal __instance As Form)
+        GetType(Form).GetField("shown_raised", Members).SetValue(__instance, True)
+        If __instance.IsHandleCreated AndAlso Not __instance.IsDisposed Then
+            __instance.BeginInvoke(New System.Windows.Forms.MethodInvoker( _
+                Sub()
+                    If Not __instance.IsDisposed Then
+                        GetType(Form).GetMethod("OnShown", Members).Invoke(__instance, New Object() {EventArgs.Empty})
+                    End If
+                End Sub))
+        End If
+    End Sub
 
 End Class

@@ -44,8 +44,8 @@ Namespace Jobs.Wizard
         End Function
 
         ''' <summary>
-        ''' The wizard's first step: the new member's names and birth date typed (each change of
-        ''' a new member's birth date is confirmed by an information box) and Make Participant.
+        ''' The wizard's first step: the new member's names and birth date typed and Make
+        ''' Participant.
         ''' </summary>
         Public Shared Sub ExpectNewMember(ByVal firstName As String, ByVal lastName As String, ByVal birthDate As Date)
             Dialogs.Expect(Of NewMember)( _
@@ -55,8 +55,6 @@ Namespace Jobs.Wizard
                     Dialogs.TypeText(view, "dtmBirthDate", birthDate.ToString("MM/dd/yyyy"))
                     Dialogs.Click(view, "btnMakeParticipant")
                 End Sub)
-            Dialogs.ExpectMessage("OK")
-            Dialogs.ExpectMessage("OK")
         End Sub
 
         ''' <summary>
