@@ -7,52 +7,19 @@ Imports Microsoft.Practices.EnterpriseLibrary.Validation.Validators
 Namespace Microsoft.Practices.EnterpriseLibrary.Validation
 
     ''' <summary>
-    ''' One rule that failed: its message, the object checked, the name of the member checked and
-    ''' the validator that found it.
+    ''' One rule that failed, with its message.
     ''' </summary>
     Public Class ValidationResult
 
         Private ReadOnly _message As String
-        Private ReadOnly _target As Object
-        Private ReadOnly _key As String
-        Private ReadOnly _tag As String
-        Private ReadOnly _validator As Validator
 
-        Public Sub New(ByVal message As String, ByVal target As Object, ByVal key As String, ByVal tag As String, ByVal validator As Validator)
+        Public Sub New(ByVal message As String)
             _message = message
-            _target = target
-            _key = key
-            _tag = tag
-            _validator = validator
         End Sub
 
         Public ReadOnly Property Message() As String
             Get
                 Return _message
-            End Get
-        End Property
-
-        Public ReadOnly Property Target() As Object
-            Get
-                Return _target
-            End Get
-        End Property
-
-        Public ReadOnly Property Key() As String
-            Get
-                Return _key
-            End Get
-        End Property
-
-        Public ReadOnly Property Tag() As String
-            Get
-                Return _tag
-            End Get
-        End Property
-
-        Public ReadOnly Property Validator() As Validator
-            Get
-                Return _validator
             End Get
         End Property
 
@@ -90,35 +57,16 @@ Namespace Microsoft.Practices.EnterpriseLibrary.Validation
     End Class
 
     ''' <summary>
-    ''' Checks one value. DoValidate adds a result for each rule the value breaks.
+    ''' Checks one value of the object checked. DoValidate adds a result for each rule the value
+    ''' breaks.
     ''' </summary>
     Public MustInherit Class Validator
 
-        Private ReadOnly _messageTemplate As String
-        Private ReadOnly _tag As String
-
-        Protected Sub New(ByVal messageTemplate As String, ByVal tag As String)
-            _messageTemplate = messageTemplate
-            _tag = tag
+        Public Sub Validate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal validationResults As ValidationResults)
+            DoValidate(objectToValidate, currentTarget, validationResults)
         End Sub
 
-        Public ReadOnly Property MessageTemplate() As String
-            Get
-                Return _messageTemplate
-            End Get
-        End Property
-
-        Public ReadOnly Property Tag() As String
-            Get
-                Return _tag
-            End Get
-        End Property
-
-        Public Sub Validate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal key As String, ByVal validationResults As ValidationResults)
-            DoValidate(objectToValidate, currentTarget, key, validationResults)
-        End Sub
-
-        Protected MustOverride Sub DoValidate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal key As String, ByVal validationResults As ValidationResults)
+        Protected MustOverride Sub DoValidate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal validationResults As ValidationResults)
 
     End Class
 
@@ -143,7 +91,7 @@ Namespace Microsoft.Practices.EnterpriseLibrary.Validation
                 End If
                 Dim value As Object = prop.GetValue(target, Nothing)
                 For Each attribute As ValidatorAttribute In attributes
-                    attribute.CreateValidator(prop.PropertyType).Validate(value, target, prop.Name, results)
+                    attribute.CreateValidator(prop.PropertyType).Validate(value, target, results)
                 Next
             Next
             Return results
@@ -161,27 +109,6 @@ Namespace Microsoft.Practices.EnterpriseLibrary.Validation.Validators
     <AttributeUsage(AttributeTargets.Property, AllowMultiple:=True)> _
     Public MustInherit Class ValidatorAttribute
         Inherits Attribute
-
-        Private _messageTemplate As String
-        Private _tag As String
-
-        Public Property MessageTemplate() As String
-            Get
-                Return _messageTemplate
-            End Get
-            Set(ByVal value As String)
-                _messageTemplate = value
-            End Set
-        End Property
-
-        Public Property Tag() As String
-            Get
-                Return _tag
-            End Get
-            Set(ByVal value As String)
-                _tag = value
-            End Set
-        End Property
 
         Public Function CreateValidator(ByVal targetType As Type) As Validator
             Return DoCreateValidator(targetType)

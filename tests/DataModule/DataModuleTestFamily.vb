@@ -47,7 +47,6 @@ Namespace DataModule
             Pregnancy.InsertDt = DateTimeOffset.Now.AddMonths(-8)
             Dim born As New cInfantBorn
             born.ID = Guid.NewGuid()
-            born.Preg_ID = Pregnancy.ID
             born.FmemId = Infant.ID
             Pregnancy.cInfantBornList.Add(born)
             MotherParticipant.cPregnancyList.Add(Pregnancy)

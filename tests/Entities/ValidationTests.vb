@@ -31,7 +31,7 @@ Namespace Entities
             member.BirthDtDate = Date.Today.AddDays(1)
             Dim found As WICValidationResult = Results(member).Single()
             Assert.Equal("9024", found.Message)
-            Assert.Equal("BirthDtDate", found.Key)
+            Assert.Equal("Date of Birth", CStr(found.Parameters(0)))
         End Sub
 
         <Fact>

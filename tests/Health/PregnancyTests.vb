@@ -49,7 +49,7 @@ Namespace Health
             Assert.Equal(39.2D, infant.CalcWksGestBasedOnPregRecord(Nothing))
 
             Dim pregnancy As New cPregnancy With {.Part_ID = mother.ID, .LastMenstrualPeriodDate = HealthFamily.DaysAgo(20 + 250)}
-            pregnancy.cInfantBornList.Add(New cInfantBorn With {.Preg_ID = pregnancy.ID, .FmemId = infant.FMem_ID})
+            pregnancy.cInfantBornList.Add(New cInfantBorn With {.FmemId = infant.FMem_ID})
             mother.cPregnancyList.Add(pregnancy)
             infant.MomPart_ID = mother.ID
             Assert.Equal(35.5D, infant.CalcWksGestBasedOnPregRecord(Nothing))

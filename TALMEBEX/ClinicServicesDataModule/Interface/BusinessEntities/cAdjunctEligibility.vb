@@ -8,7 +8,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
 
         Private _part_ID As Guid
         Private _incD_ID As Guid
-        Private _adjunctTypeCd As String
 
         ''' <summary>
         ''' A record as loaded.
@@ -31,15 +30,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As Guid)
                 _incD_ID = value
-            End Set
-        End Property
-
-        Public Property AdjunctTypeCd() As String
-            Get
-                Return _adjunctTypeCd
-            End Get
-            Set(ByVal value As String)
-                _adjunctTypeCd = value
             End Set
         End Property
 

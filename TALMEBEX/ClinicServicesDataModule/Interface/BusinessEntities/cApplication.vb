@@ -21,7 +21,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _cCertificationList As New ClientList(Of cCertification)
         Private _cCertificationDeletedList As New ClientList(Of cCertification)
         Private _cParticipantStatusList As New ClientList(Of cParticipantStatus)
-        Private _cParticipantStatusDeletedList As New ClientList(Of cParticipantStatus)
 
         ''' <summary>
         ''' A record as loaded.
@@ -129,15 +128,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cParticipantStatus))
                 _cParticipantStatusList = If(value, New ClientList(Of cParticipantStatus))
-            End Set
-        End Property
-
-        Public Property cParticipantStatusDeletedList() As ClientList(Of cParticipantStatus)
-            Get
-                Return _cParticipantStatusDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantStatus))
-                _cParticipantStatusDeletedList = If(value, New ClientList(Of cParticipantStatus))
             End Set
         End Property
 

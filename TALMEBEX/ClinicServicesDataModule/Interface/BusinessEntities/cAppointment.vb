@@ -11,7 +11,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
 
         Private _benF_ID As Guid
         Private _appointmentTypeCd As String
-        Private _appointmentDt As DateTimeOffset?
         Private _cAppointmentParticipantList As New ClientList(Of cAppointmentParticipant)
         Private _cAppointmentParticipantDeletedList As New ClientList(Of cAppointmentParticipant)
 
@@ -36,15 +35,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As String)
                 _appointmentTypeCd = value
-            End Set
-        End Property
-
-        Public Property AppointmentDt() As DateTimeOffset?
-            Get
-                Return _appointmentDt
-            End Get
-            Set(ByVal value As DateTimeOffset?)
-                _appointmentDt = value
             End Set
         End Property
 

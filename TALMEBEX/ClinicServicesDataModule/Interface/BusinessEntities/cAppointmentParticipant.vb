@@ -6,7 +6,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cAppointmentParticipant
         Inherits BusinessEntityBase
 
-        Private _appt_ID As Guid
         Private _part_ID As Guid
 
         ''' <summary>
@@ -14,15 +13,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Appt_ID() As Guid
-            Get
-                Return _appt_ID
-            End Get
-            Set(ByVal value As Guid)
-                _appt_ID = value
-            End Set
-        End Property
 
         Public Property Part_ID() As Guid
             Get

@@ -17,7 +17,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _cIncomeFamilyList As New ClientList(Of cIncomeFamily)
         Private _cIncomeFamilyDeletedList As New ClientList(Of cIncomeFamily)
         Private _cFamilyCarePlanList As New cFamilyCarePlanClientList
-        Private _cFamilyCarePlanDeletedList As New ClientList(Of cFamilyCarePlan)
 
         ''' <summary>
         ''' A record as loaded.
@@ -101,15 +100,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As cFamilyCarePlanClientList)
                 _cFamilyCarePlanList = If(value, New cFamilyCarePlanClientList)
-            End Set
-        End Property
-
-        Public Property cFamilyCarePlanDeletedList() As ClientList(Of cFamilyCarePlan)
-            Get
-                Return _cFamilyCarePlanDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cFamilyCarePlan))
-                _cFamilyCarePlanDeletedList = If(value, New ClientList(Of cFamilyCarePlan))
             End Set
         End Property
 

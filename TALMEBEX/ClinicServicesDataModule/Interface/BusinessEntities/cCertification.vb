@@ -16,7 +16,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _categoricalEligibilityEndDt As DateTimeOffset
         Private _application As cApplication
         Private _cCertificationTerminationList As New ClientList(Of cCertificationTermination)
-        Private _cCertificationTerminationDeletedList As New ClientList(Of cCertificationTermination)
 
         ''' <summary>
         ''' A record as loaded.
@@ -75,15 +74,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cCertificationTermination))
                 _cCertificationTerminationList = If(value, New ClientList(Of cCertificationTermination))
-            End Set
-        End Property
-
-        Public Property cCertificationTerminationDeletedList() As ClientList(Of cCertificationTermination)
-            Get
-                Return _cCertificationTerminationDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cCertificationTermination))
-                _cCertificationTerminationDeletedList = If(value, New ClientList(Of cCertificationTermination))
             End Set
         End Property
 

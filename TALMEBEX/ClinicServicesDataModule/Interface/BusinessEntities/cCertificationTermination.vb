@@ -6,7 +6,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cCertificationTermination
         Inherits BusinessEntityBase
 
-        Private _cert_ID As Guid
         Private _terminationDt As DateTimeOffset
         Private _certTermReasonCd As String
 
@@ -15,15 +14,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Cert_ID() As Guid
-            Get
-                Return _cert_ID
-            End Get
-            Set(ByVal value As Guid)
-                _cert_ID = value
-            End Set
-        End Property
 
         Public Property TerminationDt() As DateTimeOffset
             Get

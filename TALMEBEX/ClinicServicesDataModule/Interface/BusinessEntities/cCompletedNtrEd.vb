@@ -16,9 +16,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _refusedIn As Boolean
         Private _current As Boolean
         Private _cParticipantCounselingPointList As New ClientList(Of cParticipantCounselingPoint)
-        Private _cParticipantCounselingPointDeletedList As New ClientList(Of cParticipantCounselingPoint)
         Private _cParticipantPamphletList As New ClientList(Of cParticipantPamphlet)
-        Private _cParticipantPamphletDeletedList As New ClientList(Of cParticipantPamphlet)
 
         ''' <summary>
         ''' A record as loaded.
@@ -92,30 +90,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cParticipantCounselingPointDeletedList() As ClientList(Of cParticipantCounselingPoint)
-            Get
-                Return _cParticipantCounselingPointDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantCounselingPoint))
-                _cParticipantCounselingPointDeletedList = If(value, New ClientList(Of cParticipantCounselingPoint))
-            End Set
-        End Property
-
         Public Property cParticipantPamphletList() As ClientList(Of cParticipantPamphlet)
             Get
                 Return _cParticipantPamphletList
             End Get
             Set(ByVal value As ClientList(Of cParticipantPamphlet))
                 _cParticipantPamphletList = If(value, New ClientList(Of cParticipantPamphlet))
-            End Set
-        End Property
-
-        Public Property cParticipantPamphletDeletedList() As ClientList(Of cParticipantPamphlet)
-            Get
-                Return _cParticipantPamphletDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantPamphlet))
-                _cParticipantPamphletDeletedList = If(value, New ClientList(Of cParticipantPamphlet))
             End Set
         End Property
 

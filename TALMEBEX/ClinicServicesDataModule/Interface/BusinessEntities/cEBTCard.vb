@@ -7,7 +7,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Inherits BusinessEntityBase
 
         Private _incF_ID As Guid
-        Private _cardNr As String
         Private _statusCd As String
         Private _issueDt As DateTimeOffset?
         Private _deactivatedDt As DateTimeOffset?
@@ -24,15 +23,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As Guid)
                 _incF_ID = value
-            End Set
-        End Property
-
-        Public Property CardNr() As String
-            Get
-                Return _cardNr
-            End Get
-            Set(ByVal value As String)
-                _cardNr = value
             End Set
         End Property
 

@@ -36,7 +36,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _cFMAliasList As New ClientList(Of cFMAlias)
         Private _cFMAliasDeletedList As New ClientList(Of cFMAlias)
         Private _cProxyEndorserApprovalList As New ClientList(Of cProxyEndorserApproval)
-        Private _cProxyEndorserApprovalDeletedList As New ClientList(Of cProxyEndorserApproval)
 
         ''' <summary>
         ''' A record as loaded.
@@ -292,15 +291,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cProxyEndorserApprovalDeletedList() As ClientList(Of cProxyEndorserApproval)
-            Get
-                Return _cProxyEndorserApprovalDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cProxyEndorserApproval))
-                _cProxyEndorserApprovalDeletedList = If(value, New ClientList(Of cProxyEndorserApproval))
-            End Set
-        End Property
-
         ''' <summary>
         ''' The family the member belongs to; Nothing until cBenefitFamily.LinkChildren links it.
         ''' </summary>
@@ -476,7 +466,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' <summary>
         ''' Hide reason code of a member who no longer lives with the family.
         ''' </summary>
-        Public Const NoLongerWithFamilyHideReason As String = "NLWF"
+        Public Const NoLongerWithFamilyHideReason As String = "MOVD"
 
         Public ReadOnly Property IsDeceased() As Boolean
             Get

@@ -20,11 +20,8 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _endDtDate As Date?
         Private _insertDt As DateTimeOffset
         Private _cIncomeDetermList As New ClientList(Of cIncomeDeterm)
-        Private _cIncomeDetermDeletedList As New ClientList(Of cIncomeDeterm)
         Private _cEBTCardList As New ClientList(Of cEBTCard)
-        Private _cEBTCardDeletedList As New ClientList(Of cEBTCard)
         Private _cEUIssuanceRemovedList As New ClientList(Of cEUIssuanceRemoved)
-        Private _cEUIssuanceRemovedDeletedList As New ClientList(Of cEUIssuanceRemoved)
 
         ''' <summary>
         ''' A record as loaded.
@@ -139,15 +136,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cIncomeDetermDeletedList() As ClientList(Of cIncomeDeterm)
-            Get
-                Return _cIncomeDetermDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cIncomeDeterm))
-                _cIncomeDetermDeletedList = If(value, New ClientList(Of cIncomeDeterm))
-            End Set
-        End Property
-
         Public Property cEBTCardList() As ClientList(Of cEBTCard)
             Get
                 Return _cEBTCardList
@@ -157,30 +145,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cEBTCardDeletedList() As ClientList(Of cEBTCard)
-            Get
-                Return _cEBTCardDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cEBTCard))
-                _cEBTCardDeletedList = If(value, New ClientList(Of cEBTCard))
-            End Set
-        End Property
-
         Public Property cEUIssuanceRemovedList() As ClientList(Of cEUIssuanceRemoved)
             Get
                 Return _cEUIssuanceRemovedList
             End Get
             Set(ByVal value As ClientList(Of cEUIssuanceRemoved))
                 _cEUIssuanceRemovedList = If(value, New ClientList(Of cEUIssuanceRemoved))
-            End Set
-        End Property
-
-        Public Property cEUIssuanceRemovedDeletedList() As ClientList(Of cEUIssuanceRemoved)
-            Get
-                Return _cEUIssuanceRemovedDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cEUIssuanceRemoved))
-                _cEUIssuanceRemovedDeletedList = If(value, New ClientList(Of cEUIssuanceRemoved))
             End Set
         End Property
 

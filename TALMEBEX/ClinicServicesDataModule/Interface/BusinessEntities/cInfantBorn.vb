@@ -6,7 +6,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cInfantBorn
         Inherits BusinessEntityBase
 
-        Private _preg_ID As Guid
         Private _fmemId As Guid
         Private _infantFullName As String
 
@@ -15,15 +14,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Preg_ID() As Guid
-            Get
-                Return _preg_ID
-            End Get
-            Set(ByVal value As Guid)
-                _preg_ID = value
-            End Set
-        End Property
 
         Public Property FmemId() As Guid
             Get

@@ -21,7 +21,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _lifeStyleTextbox1 As String
         Private _socialEnvironmentTextbox1 As String
         Private _cChildInterviewRiskList As New ClientList(Of cChildInterviewRisk)
-        Private _cChildInterviewRiskDeletedList As New ClientList(Of cChildInterviewRisk)
 
         ''' <summary>
         ''' A record as loaded.
@@ -143,15 +142,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cChildInterviewRisk))
                 _cChildInterviewRiskList = If(value, New ClientList(Of cChildInterviewRisk))
-            End Set
-        End Property
-
-        Public Property cChildInterviewRiskDeletedList() As ClientList(Of cChildInterviewRisk)
-            Get
-                Return _cChildInterviewRiskDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cChildInterviewRisk))
-                _cChildInterviewRiskDeletedList = If(value, New ClientList(Of cChildInterviewRisk))
             End Set
         End Property
 

@@ -20,7 +20,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _oralHealthTextbox1 As String
         Private _lifeStyleTextbox1 As String
         Private _cInfantInterviewRiskList As New ClientList(Of cInfantInterviewRisk)
-        Private _cInfantInterviewRiskDeletedList As New ClientList(Of cInfantInterviewRisk)
 
         ''' <summary>
         ''' A record as loaded.
@@ -133,15 +132,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cInfantInterviewRisk))
                 _cInfantInterviewRiskList = If(value, New ClientList(Of cInfantInterviewRisk))
-            End Set
-        End Property
-
-        Public Property cInfantInterviewRiskDeletedList() As ClientList(Of cInfantInterviewRisk)
-            Get
-                Return _cInfantInterviewRiskDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cInfantInterviewRisk))
-                _cInfantInterviewRiskDeletedList = If(value, New ClientList(Of cInfantInterviewRisk))
             End Set
         End Property
 

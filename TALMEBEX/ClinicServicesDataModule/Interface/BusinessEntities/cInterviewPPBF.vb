@@ -22,7 +22,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _lifeStyleTextbox1 As String
         Private _socialEnvironmentTextbox1 As String
         Private _cPPBFInterviewRiskList As New ClientList(Of cPPBFInterviewRisk)
-        Private _cPPBFInterviewRiskDeletedList As New ClientList(Of cPPBFInterviewRisk)
 
         ''' <summary>
         ''' A record as loaded.
@@ -153,15 +152,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cPPBFInterviewRisk))
                 _cPPBFInterviewRiskList = If(value, New ClientList(Of cPPBFInterviewRisk))
-            End Set
-        End Property
-
-        Public Property cPPBFInterviewRiskDeletedList() As ClientList(Of cPPBFInterviewRisk)
-            Get
-                Return _cPPBFInterviewRiskDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cPPBFInterviewRisk))
-                _cPPBFInterviewRiskDeletedList = If(value, New ClientList(Of cPPBFInterviewRisk))
             End Set
         End Property
 

@@ -18,7 +18,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _bFPreparationTextbox2 As String
         Private _socialEnvironmentTextbox1 As String
         Private _cPregnantInterviewRiskList As New ClientList(Of cPregnantInterviewRisk)
-        Private _cPregnantInterviewRiskDeletedList As New ClientList(Of cPregnantInterviewRisk)
 
         ''' <summary>
         ''' A record as loaded.
@@ -113,15 +112,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cPregnantInterviewRisk))
                 _cPregnantInterviewRiskList = If(value, New ClientList(Of cPregnantInterviewRisk))
-            End Set
-        End Property
-
-        Public Property cPregnantInterviewRiskDeletedList() As ClientList(Of cPregnantInterviewRisk)
-            Get
-                Return _cPregnantInterviewRiskDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cPregnantInterviewRisk))
-                _cPregnantInterviewRiskDeletedList = If(value, New ClientList(Of cPregnantInterviewRisk))
             End Set
         End Property
 

@@ -29,17 +29,13 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _modifiedUserName As String
         Private _modifiedDt As DateTimeOffset?
         Private _cParticipantTypeList As New ClientList(Of cParticipantType)
-        Private _cParticipantTypeDeletedList As New ClientList(Of cParticipantType)
         Private _cApplicationList As New ClientList(Of cApplication)
         Private _cApplicationDeletedList As New ClientList(Of cApplication)
         Private _cParticipantRaceList As New ClientList(Of cParticipantRace)
         Private _cParticipantRaceDeletedList As New ClientList(Of cParticipantRace)
         Private _cParticipantIncFamilyList As New ClientList(Of cParticipantIncFamily)
-        Private _cParticipantIncFamilyDeletedList As New ClientList(Of cParticipantIncFamily)
         Private _cParticipantBenefitRestrictionList As New ClientList(Of cParticipantBenefitRestriction)
-        Private _cParticipantBenefitRestrictionDeletedList As New ClientList(Of cParticipantBenefitRestriction)
         Private _cParticipantSanctionList As New ClientList(Of cParticipantSanction)
-        Private _cParticipantSanctionDeletedList As New ClientList(Of cParticipantSanction)
         Private _cParticipantEBTIssuanceList As New ClientList(Of cParticipantEBTIssuance)
         Private _cParticipantEBTIssuanceDeletedList As New ClientList(Of cParticipantEBTIssuance)
         Private _cAdjunctEligibilityList As New ClientList(Of cAdjunctEligibility)
@@ -47,34 +43,20 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _cReturnedFormulaList As New ClientList(Of cReturnedFormula)
         Private _cReturnedFormulaDeletedList As New ClientList(Of cReturnedFormula)
         Private _cParticipantReferralList As New ClientList(Of cParticipantReferral)
-        Private _cParticipantReferralDeletedList As New ClientList(Of cParticipantReferral)
         Private _cParticipantRetrievalList As New ClientList(Of cParticipantRetrieval)
         Private _cSerializedInventoryItemIssuedList As New ClientList(Of cSerializedInventoryItemIssued)
-        Private _cSerializedInventoryItemIssuedDeletedList As New ClientList(Of cSerializedInventoryItemIssued)
         Private _cAnthroList As New ClientList(Of cAnthro)
-        Private _cAnthroDeletedList As New ClientList(Of cAnthro)
         Private _cBloodWorkList As New ClientList(Of cBloodWork)
-        Private _cBloodWorkDeletedList As New ClientList(Of cBloodWork)
         Private _cPregnancyList As New ClientList(Of cPregnancy)
-        Private _cPregnancyDeletedList As New ClientList(Of cPregnancy)
         Private _cBreastfeedingList As New ClientList(Of cBreastfeeding)
-        Private _cBreastfeedingDeletedList As New ClientList(Of cBreastfeeding)
         Private _cMedicalDocumentationList As New ClientList(Of cMedicalDocumentation)
-        Private _cMedicalDocumentationDeletedList As New ClientList(Of cMedicalDocumentation)
         Private _cInterviewInfantList As New ClientList(Of cInterviewInfant)
-        Private _cInterviewInfantDeletedList As New ClientList(Of cInterviewInfant)
         Private _cInterviewChildList As New ClientList(Of cInterviewChild)
-        Private _cInterviewChildDeletedList As New ClientList(Of cInterviewChild)
         Private _cInterviewPregnantList As New ClientList(Of cInterviewPregnant)
-        Private _cInterviewPregnantDeletedList As New ClientList(Of cInterviewPregnant)
         Private _cInterviewPPBFList As New ClientList(Of cInterviewPPBF)
-        Private _cInterviewPPBFDeletedList As New ClientList(Of cInterviewPPBF)
         Private _cRiskHeaderList As New ClientList(Of cRiskHeader)
-        Private _cRiskHeaderDeletedList As New ClientList(Of cRiskHeader)
         Private _cParticipantCarePlanList As New ClientList(Of cParticipantCarePlan)
-        Private _cParticipantCarePlanDeletedList As New ClientList(Of cParticipantCarePlan)
         Private _cCompletedNtrEdList As New ClientList(Of cCompletedNtrEd)
-        Private _cCompletedNtrEdDeletedList As New ClientList(Of cCompletedNtrEd)
         Private _head2PiRAges As New ClientList(Of Custom.Head2PiRAge)
         Private _heightAges As New ClientList(Of Custom.HeightAge)
         Private _weightAges As New ClientList(Of Custom.WeightAge)
@@ -263,15 +245,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cParticipantTypeDeletedList() As ClientList(Of cParticipantType)
-            Get
-                Return _cParticipantTypeDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantType))
-                _cParticipantTypeDeletedList = If(value, New ClientList(Of cParticipantType))
-            End Set
-        End Property
-
         Public Property cApplicationList() As ClientList(Of cApplication)
             Get
                 Return _cApplicationList
@@ -317,15 +290,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cParticipantIncFamilyDeletedList() As ClientList(Of cParticipantIncFamily)
-            Get
-                Return _cParticipantIncFamilyDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantIncFamily))
-                _cParticipantIncFamilyDeletedList = If(value, New ClientList(Of cParticipantIncFamily))
-            End Set
-        End Property
-
         Public Property cParticipantBenefitRestrictionList() As ClientList(Of cParticipantBenefitRestriction)
             Get
                 Return _cParticipantBenefitRestrictionList
@@ -335,30 +299,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cParticipantBenefitRestrictionDeletedList() As ClientList(Of cParticipantBenefitRestriction)
-            Get
-                Return _cParticipantBenefitRestrictionDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantBenefitRestriction))
-                _cParticipantBenefitRestrictionDeletedList = If(value, New ClientList(Of cParticipantBenefitRestriction))
-            End Set
-        End Property
-
         Public Property cParticipantSanctionList() As ClientList(Of cParticipantSanction)
             Get
                 Return _cParticipantSanctionList
             End Get
             Set(ByVal value As ClientList(Of cParticipantSanction))
                 _cParticipantSanctionList = If(value, New ClientList(Of cParticipantSanction))
-            End Set
-        End Property
-
-        Public Property cParticipantSanctionDeletedList() As ClientList(Of cParticipantSanction)
-            Get
-                Return _cParticipantSanctionDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantSanction))
-                _cParticipantSanctionDeletedList = If(value, New ClientList(Of cParticipantSanction))
             End Set
         End Property
 
@@ -425,15 +371,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cParticipantReferralDeletedList() As ClientList(Of cParticipantReferral)
-            Get
-                Return _cParticipantReferralDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantReferral))
-                _cParticipantReferralDeletedList = If(value, New ClientList(Of cParticipantReferral))
-            End Set
-        End Property
-
         Public Property cParticipantRetrievalList() As ClientList(Of cParticipantRetrieval)
             Get
                 Return _cParticipantRetrievalList
@@ -452,30 +389,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cSerializedInventoryItemIssuedDeletedList() As ClientList(Of cSerializedInventoryItemIssued)
-            Get
-                Return _cSerializedInventoryItemIssuedDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cSerializedInventoryItemIssued))
-                _cSerializedInventoryItemIssuedDeletedList = If(value, New ClientList(Of cSerializedInventoryItemIssued))
-            End Set
-        End Property
-
         Public Property cAnthroList() As ClientList(Of cAnthro)
             Get
                 Return _cAnthroList
             End Get
             Set(ByVal value As ClientList(Of cAnthro))
                 _cAnthroList = If(value, New ClientList(Of cAnthro))
-            End Set
-        End Property
-
-        Public Property cAnthroDeletedList() As ClientList(Of cAnthro)
-            Get
-                Return _cAnthroDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cAnthro))
-                _cAnthroDeletedList = If(value, New ClientList(Of cAnthro))
             End Set
         End Property
 
@@ -488,30 +407,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cBloodWorkDeletedList() As ClientList(Of cBloodWork)
-            Get
-                Return _cBloodWorkDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cBloodWork))
-                _cBloodWorkDeletedList = If(value, New ClientList(Of cBloodWork))
-            End Set
-        End Property
-
         Public Property cPregnancyList() As ClientList(Of cPregnancy)
             Get
                 Return _cPregnancyList
             End Get
             Set(ByVal value As ClientList(Of cPregnancy))
                 _cPregnancyList = If(value, New ClientList(Of cPregnancy))
-            End Set
-        End Property
-
-        Public Property cPregnancyDeletedList() As ClientList(Of cPregnancy)
-            Get
-                Return _cPregnancyDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cPregnancy))
-                _cPregnancyDeletedList = If(value, New ClientList(Of cPregnancy))
             End Set
         End Property
 
@@ -524,30 +425,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cBreastfeedingDeletedList() As ClientList(Of cBreastfeeding)
-            Get
-                Return _cBreastfeedingDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cBreastfeeding))
-                _cBreastfeedingDeletedList = If(value, New ClientList(Of cBreastfeeding))
-            End Set
-        End Property
-
         Public Property cMedicalDocumentationList() As ClientList(Of cMedicalDocumentation)
             Get
                 Return _cMedicalDocumentationList
             End Get
             Set(ByVal value As ClientList(Of cMedicalDocumentation))
                 _cMedicalDocumentationList = If(value, New ClientList(Of cMedicalDocumentation))
-            End Set
-        End Property
-
-        Public Property cMedicalDocumentationDeletedList() As ClientList(Of cMedicalDocumentation)
-            Get
-                Return _cMedicalDocumentationDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cMedicalDocumentation))
-                _cMedicalDocumentationDeletedList = If(value, New ClientList(Of cMedicalDocumentation))
             End Set
         End Property
 
@@ -560,30 +443,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cInterviewInfantDeletedList() As ClientList(Of cInterviewInfant)
-            Get
-                Return _cInterviewInfantDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cInterviewInfant))
-                _cInterviewInfantDeletedList = If(value, New ClientList(Of cInterviewInfant))
-            End Set
-        End Property
-
         Public Property cInterviewChildList() As ClientList(Of cInterviewChild)
             Get
                 Return _cInterviewChildList
             End Get
             Set(ByVal value As ClientList(Of cInterviewChild))
                 _cInterviewChildList = If(value, New ClientList(Of cInterviewChild))
-            End Set
-        End Property
-
-        Public Property cInterviewChildDeletedList() As ClientList(Of cInterviewChild)
-            Get
-                Return _cInterviewChildDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cInterviewChild))
-                _cInterviewChildDeletedList = If(value, New ClientList(Of cInterviewChild))
             End Set
         End Property
 
@@ -596,30 +461,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cInterviewPregnantDeletedList() As ClientList(Of cInterviewPregnant)
-            Get
-                Return _cInterviewPregnantDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cInterviewPregnant))
-                _cInterviewPregnantDeletedList = If(value, New ClientList(Of cInterviewPregnant))
-            End Set
-        End Property
-
         Public Property cInterviewPPBFList() As ClientList(Of cInterviewPPBF)
             Get
                 Return _cInterviewPPBFList
             End Get
             Set(ByVal value As ClientList(Of cInterviewPPBF))
                 _cInterviewPPBFList = If(value, New ClientList(Of cInterviewPPBF))
-            End Set
-        End Property
-
-        Public Property cInterviewPPBFDeletedList() As ClientList(Of cInterviewPPBF)
-            Get
-                Return _cInterviewPPBFDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cInterviewPPBF))
-                _cInterviewPPBFDeletedList = If(value, New ClientList(Of cInterviewPPBF))
             End Set
         End Property
 
@@ -632,15 +479,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cRiskHeaderDeletedList() As ClientList(Of cRiskHeader)
-            Get
-                Return _cRiskHeaderDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cRiskHeader))
-                _cRiskHeaderDeletedList = If(value, New ClientList(Of cRiskHeader))
-            End Set
-        End Property
-
         Public Property cParticipantCarePlanList() As ClientList(Of cParticipantCarePlan)
             Get
                 Return _cParticipantCarePlanList
@@ -650,30 +488,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cParticipantCarePlanDeletedList() As ClientList(Of cParticipantCarePlan)
-            Get
-                Return _cParticipantCarePlanDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantCarePlan))
-                _cParticipantCarePlanDeletedList = If(value, New ClientList(Of cParticipantCarePlan))
-            End Set
-        End Property
-
         Public Property cCompletedNtrEdList() As ClientList(Of cCompletedNtrEd)
             Get
                 Return _cCompletedNtrEdList
             End Get
             Set(ByVal value As ClientList(Of cCompletedNtrEd))
                 _cCompletedNtrEdList = If(value, New ClientList(Of cCompletedNtrEd))
-            End Set
-        End Property
-
-        Public Property cCompletedNtrEdDeletedList() As ClientList(Of cCompletedNtrEd)
-            Get
-                Return _cCompletedNtrEdDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cCompletedNtrEd))
-                _cCompletedNtrEdDeletedList = If(value, New ClientList(Of cCompletedNtrEd))
             End Set
         End Property
 

@@ -7,7 +7,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Inherits BusinessEntityBase
 
         Private _part_ID As Guid
-        Private _restrictionCd As String
         Private _beginDt As DateTimeOffset?
         Private _endDt As DateTimeOffset?
 
@@ -31,15 +30,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As Guid)
                 _part_ID = value
-            End Set
-        End Property
-
-        Public Property RestrictionCd() As String
-            Get
-                Return _restrictionCd
-            End Get
-            Set(ByVal value As String)
-                _restrictionCd = value
             End Set
         End Property
 

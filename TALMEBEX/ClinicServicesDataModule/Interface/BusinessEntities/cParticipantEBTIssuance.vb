@@ -20,7 +20,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _lastUseDtAsSaved As DateTimeOffset?
         Private _lastUseDtDate As Date?
         Private _cParticipantEBTIssueFoodList As New ClientList(Of cParticipantEBTIssueFood)
-        Private _cParticipantEBTIssueFoodDeletedList As New ClientList(Of cParticipantEBTIssueFood)
 
         ''' <summary>
         ''' A record as loaded.
@@ -133,15 +132,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cParticipantEBTIssueFood))
                 _cParticipantEBTIssueFoodList = If(value, New ClientList(Of cParticipantEBTIssueFood))
-            End Set
-        End Property
-
-        Public Property cParticipantEBTIssueFoodDeletedList() As ClientList(Of cParticipantEBTIssueFood)
-            Get
-                Return _cParticipantEBTIssueFoodDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cParticipantEBTIssueFood))
-                _cParticipantEBTIssueFoodDeletedList = If(value, New ClientList(Of cParticipantEBTIssueFood))
             End Set
         End Property
 

@@ -6,7 +6,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cParticipantEBTIssueFood
         Inherits BusinessEntityBase
 
-        Private _pEI_ID As Guid
         Private _pCon_ID As Guid
         Private _quantity As Decimal?
 
@@ -15,15 +14,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property PEI_ID() As Guid
-            Get
-                Return _pEI_ID
-            End Get
-            Set(ByVal value As Guid)
-                _pEI_ID = value
-            End Set
-        End Property
 
         Public Property PCon_ID() As Guid
             Get

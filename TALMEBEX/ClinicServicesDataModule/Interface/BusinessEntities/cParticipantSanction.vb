@@ -7,7 +7,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Inherits BusinessEntityBase
 
         Private _part_ID As Guid
-        Private _sanctionCd As String
         Private _beginDt As DateTimeOffset
         Private _endDt As DateTimeOffset
 
@@ -23,15 +22,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As Guid)
                 _part_ID = value
-            End Set
-        End Property
-
-        Public Property SanctionCd() As String
-            Get
-                Return _sanctionCd
-            End Get
-            Set(ByVal value As String)
-                _sanctionCd = value
             End Set
         End Property
 

@@ -20,7 +20,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _prePregnancyBMI As Decimal?
         Private _insertDt As DateTimeOffset
         Private _cInfantBornList As New ClientList(Of cInfantBorn)
-        Private _cInfantBornDeletedList As New ClientList(Of cInfantBorn)
 
         ''' <summary>
         ''' A record as loaded.
@@ -133,15 +132,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cInfantBorn))
                 _cInfantBornList = If(value, New ClientList(Of cInfantBorn))
-            End Set
-        End Property
-
-        Public Property cInfantBornDeletedList() As ClientList(Of cInfantBorn)
-            Get
-                Return _cInfantBornDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cInfantBorn))
-                _cInfantBornDeletedList = If(value, New ClientList(Of cInfantBorn))
             End Set
         End Property
 

@@ -7,7 +7,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cRiskDet
         Inherits BusinessEntityBase
 
-        Private _riskH_ID As Guid
         Private _participantRiskCd As String
         Private _name As String
         Private _highRiskIn As Boolean
@@ -17,15 +16,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property RiskH_ID() As Guid
-            Get
-                Return _riskH_ID
-            End Get
-            Set(ByVal value As Guid)
-                _riskH_ID = value
-            End Set
-        End Property
 
         Public Property ParticipantRiskCd() As String
             Get

@@ -11,7 +11,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _part_ID As Guid
         Private _recordedDt As DateTimeOffset
         Private _cRiskDetList As New ClientList(Of cRiskDet)
-        Private _cRiskDetDeletedList As New ClientList(Of cRiskDet)
 
         ''' <summary>
         ''' A record as loaded.
@@ -43,15 +42,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cRiskDet))
                 _cRiskDetList = If(value, New ClientList(Of cRiskDet))
-            End Set
-        End Property
-
-        Public Property cRiskDetDeletedList() As ClientList(Of cRiskDet)
-            Get
-                Return _cRiskDetDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cRiskDet))
-                _cRiskDetDeletedList = If(value, New ClientList(Of cRiskDet))
             End Set
         End Property
 

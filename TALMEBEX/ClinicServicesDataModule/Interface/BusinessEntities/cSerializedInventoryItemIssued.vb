@@ -9,7 +9,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
 
         Private _part_ID As Guid
         Private _itemTypeCd As String
-        Private _serialNr As String
         Private _issueDt As DateTimeOffset
         Private _returnDt As DateTimeOffset?
 
@@ -34,15 +33,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As String)
                 _itemTypeCd = value
-            End Set
-        End Property
-
-        Public Property SerialNr() As String
-            Get
-                Return _serialNr
-            End Get
-            Set(ByVal value As String)
-                _serialNr = value
             End Set
         End Property
 

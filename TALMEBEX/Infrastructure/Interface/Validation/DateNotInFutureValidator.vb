@@ -19,18 +19,6 @@ Namespace Infrastructure.Interface
             _label = label
         End Sub
 
-        Public ReadOnly Property ErrorNumber() As Integer
-            Get
-                Return _errorNumber
-            End Get
-        End Property
-
-        Public ReadOnly Property Label() As String
-            Get
-                Return _label
-            End Get
-        End Property
-
         Protected Overrides Function DoCreateValidator(ByVal targetType As Type) As Validator
             Return New DateNotInFutureValidator(_errorNumber, _label)
         End Function
@@ -44,12 +32,11 @@ Namespace Infrastructure.Interface
         Private ReadOnly _label As String
 
         Public Sub New(ByVal errorNumber As Integer, ByVal label As String)
-            MyBase.New(errorNumber.ToString(), Nothing)
             _errorNumber = errorNumber
             _label = label
         End Sub
 
-        Protected Overrides Sub DoValidate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal key As String, ByVal validationResults As ValidationResults)
+        Protected Overrides Sub DoValidate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal validationResults As ValidationResults)
             Dim day As Date
             If TypeOf objectToValidate Is DateTimeOffset Then
                 day = CType(objectToValidate, DateTimeOffset).Date
@@ -59,7 +46,7 @@ Namespace Infrastructure.Interface
                 Return
             End If
             If day > Date.Today Then
-                validationResults.AddResult(New WICValidationResult(_errorNumber, currentTarget, key, Me, _label))
+                validationResults.AddResult(New WICValidationResult(_errorNumber, _label))
             End If
         End Sub
 

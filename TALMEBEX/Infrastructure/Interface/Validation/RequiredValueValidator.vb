@@ -22,18 +22,6 @@ Namespace Infrastructure.Interface
             _label = label
         End Sub
 
-        Public ReadOnly Property ErrorNumber() As Integer
-            Get
-                Return _errorNumber
-            End Get
-        End Property
-
-        Public ReadOnly Property Label() As String
-            Get
-                Return _label
-            End Get
-        End Property
-
         ''' <summary>
         ''' The name of a Boolean property of the object checked that waives the rule when True.
         ''' </summary>
@@ -60,7 +48,6 @@ Namespace Infrastructure.Interface
         Private ReadOnly _unlessTrue As String
 
         Public Sub New(ByVal errorNumber As Integer, ByVal label As String, ByVal unlessTrue As String)
-            MyBase.New(errorNumber.ToString(), Nothing)
             _errorNumber = errorNumber
             _label = label
             _unlessTrue = unlessTrue
@@ -88,12 +75,12 @@ Namespace Infrastructure.Interface
             Return False
         End Function
 
-        Protected Overrides Sub DoValidate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal key As String, ByVal validationResults As ValidationResults)
+        Protected Overrides Sub DoValidate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal validationResults As ValidationResults)
             If IsWaived(currentTarget) Then
                 Return
             End If
             If IsMissing(objectToValidate) Then
-                validationResults.AddResult(New WICValidationResult(_errorNumber, currentTarget, key, Me, _label))
+                validationResults.AddResult(New WICValidationResult(_errorNumber, _label))
             End If
         End Sub
 

@@ -21,24 +21,6 @@ Namespace Infrastructure.Interface
             _label = label
         End Sub
 
-        Public ReadOnly Property MaxLength() As Integer
-            Get
-                Return _maxLength
-            End Get
-        End Property
-
-        Public ReadOnly Property ErrorNumber() As Integer
-            Get
-                Return _errorNumber
-            End Get
-        End Property
-
-        Public ReadOnly Property Label() As String
-            Get
-                Return _label
-            End Get
-        End Property
-
         Protected Overrides Function DoCreateValidator(ByVal targetType As Type) As Validator
             Return New StringLengthValidator(_maxLength, _errorNumber, _label)
         End Function
@@ -53,16 +35,15 @@ Namespace Infrastructure.Interface
         Private ReadOnly _label As String
 
         Public Sub New(ByVal maxLength As Integer, ByVal errorNumber As Integer, ByVal label As String)
-            MyBase.New(errorNumber.ToString(), Nothing)
             _maxLength = maxLength
             _errorNumber = errorNumber
             _label = label
         End Sub
 
-        Protected Overrides Sub DoValidate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal key As String, ByVal validationResults As ValidationResults)
+        Protected Overrides Sub DoValidate(ByVal objectToValidate As Object, ByVal currentTarget As Object, ByVal validationResults As ValidationResults)
             Dim text As String = TryCast(objectToValidate, String)
             If text IsNot Nothing AndAlso text.Trim().Length > _maxLength Then
-                validationResults.AddResult(New WICValidationResult(_errorNumber, currentTarget, key, Me, _label, _maxLength))
+                validationResults.AddResult(New WICValidationResult(_errorNumber, _label, _maxLength))
             End If
         End Sub
 

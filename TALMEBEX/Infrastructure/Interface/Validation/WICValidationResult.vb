@@ -11,8 +11,8 @@ Namespace Infrastructure.Interface
 
         Private ReadOnly _parameters As Object()
 
-        Public Sub New(ByVal errorNumber As Integer, ByVal target As Object, ByVal key As String, ByVal validator As Validator, ByVal ParamArray parameters As Object())
-            MyBase.New(errorNumber.ToString(), target, key, Nothing, validator)
+        Public Sub New(ByVal errorNumber As Integer, ByVal ParamArray parameters As Object())
+            MyBase.New(errorNumber.ToString())
             _parameters = parameters
         End Sub
 
