@@ -1,6 +1,6 @@
 ' Stand-in for the clinic back end: the servers behind the client contracts
-' ClinicProxyService.IClinicProxyService (rosters of unused family and person IDs, clinics,
-' state-wide dual participant search) and SystemAdminCSProxyService.ISystemAdminClinicService.
+' ClinicProxyService.IClinicProxyService (rosters of unused family and person IDs, state-wide
+' dual participant search) and SystemAdminCSProxyService.ISystemAdminClinicService.
 ' It works over its own tab-separated data files (see DataFile), read on every call, and writes
 ' the roster files back when a roster is saved.
 Imports System.IO
