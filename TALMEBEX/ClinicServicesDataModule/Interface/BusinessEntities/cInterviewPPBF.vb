@@ -12,14 +12,10 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _bFSupportTextbox2 As String
         Private _bFSupportTextbox3 As String
         Private _bFSupportTextbox4 As String
-        Private _healthMedicalTextbox1 As String
         Private _healthMedicalTextbox2 As String
         Private _healthMedicalTextbox3 As String
-        Private _nutritionPracticesTextbox1 As String
-        Private _nutritionPracticesTextbox2 As String
         Private _nutritionPracticesTextbox3 As String
         Private _nutritionPracticesTextbox4 As String
-        Private _lifeStyleTextbox1 As String
         Private _socialEnvironmentTextbox1 As String
         Private _cPPBFInterviewRiskList As New ClientList(Of cPPBFInterviewRisk)
 
@@ -65,15 +61,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property HealthMedicalTextbox1() As String
-            Get
-                Return _healthMedicalTextbox1
-            End Get
-            Set(ByVal value As String)
-                _healthMedicalTextbox1 = value
-            End Set
-        End Property
-
         Public Property HealthMedicalTextbox2() As String
             Get
                 Return _healthMedicalTextbox2
@@ -92,24 +79,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property NutritionPracticesTextbox1() As String
-            Get
-                Return _nutritionPracticesTextbox1
-            End Get
-            Set(ByVal value As String)
-                _nutritionPracticesTextbox1 = value
-            End Set
-        End Property
-
-        Public Property NutritionPracticesTextbox2() As String
-            Get
-                Return _nutritionPracticesTextbox2
-            End Get
-            Set(ByVal value As String)
-                _nutritionPracticesTextbox2 = value
-            End Set
-        End Property
-
         Public Property NutritionPracticesTextbox3() As String
             Get
                 Return _nutritionPracticesTextbox3
@@ -125,15 +94,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As String)
                 _nutritionPracticesTextbox4 = value
-            End Set
-        End Property
-
-        Public Property LifeStyleTextbox1() As String
-            Get
-                Return _lifeStyleTextbox1
-            End Get
-            Set(ByVal value As String)
-                _lifeStyleTextbox1 = value
             End Set
         End Property
 

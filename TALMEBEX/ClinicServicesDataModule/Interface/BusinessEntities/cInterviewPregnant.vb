@@ -9,11 +9,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Inherits InterviewEvaluation
 
         Private _bFInterestIn As Boolean?
-        Private _healthMedicalTextbox1 As String
         Private _healthMedicalTextbox2 As String
-        Private _nutritionPracticesTextbox1 As String
-        Private _nutritionPracticesTextbox2 As String
-        Private _lifeStyleTextbox1 As String
         Private _bFPreparationTextbox1 As String
         Private _bFPreparationTextbox2 As String
         Private _socialEnvironmentTextbox1 As String
@@ -34,48 +30,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property HealthMedicalTextbox1() As String
-            Get
-                Return _healthMedicalTextbox1
-            End Get
-            Set(ByVal value As String)
-                _healthMedicalTextbox1 = value
-            End Set
-        End Property
-
         Public Property HealthMedicalTextbox2() As String
             Get
                 Return _healthMedicalTextbox2
             End Get
             Set(ByVal value As String)
                 _healthMedicalTextbox2 = value
-            End Set
-        End Property
-
-        Public Property NutritionPracticesTextbox1() As String
-            Get
-                Return _nutritionPracticesTextbox1
-            End Get
-            Set(ByVal value As String)
-                _nutritionPracticesTextbox1 = value
-            End Set
-        End Property
-
-        Public Property NutritionPracticesTextbox2() As String
-            Get
-                Return _nutritionPracticesTextbox2
-            End Get
-            Set(ByVal value As String)
-                _nutritionPracticesTextbox2 = value
-            End Set
-        End Property
-
-        Public Property LifeStyleTextbox1() As String
-            Get
-                Return _lifeStyleTextbox1
-            End Get
-            Set(ByVal value As String)
-                _lifeStyleTextbox1 = value
             End Set
         End Property
 
