@@ -13,7 +13,8 @@ Imports HarmonyLib
 ''' the list's listeners see it; a binding source's AddNew makes the new item its current one; a
 ''' binding source whose list does not tell of changes to its items tells of a value written
 ''' into its current item through the item's properties (ListChanged, ItemChanged); a binding
-''' does not write back the value it is putting into its control; a modal form that closes does
+''' does not write back the value it is putting into its control, and on validation writes back
+''' only a value that its control changed; a modal form that closes does
 ''' not validate its controls (which would write each one back into its record); and a form
 ''' raises Shown once it has loaded, not when it is made visible.
 ''' </summary>
@@ -49,6 +50,8 @@ Friend NotInheritable Class MonoBinding
                       finalizer:=New HarmonyMethod(GetType(MonoBinding).GetMethod("LeavePush")))
         patcher.Patch(GetType(Binding).GetMethod("ControlPropertyChangedHandler", Members), _
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("NoPullWhilePushing")))
+        patcher.Patch(GetType(Binding).GetMethod("PullData", Members, Nothing, New Type() {GetType(Boolean)}, Nothing), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("PullOnlyModified")))
         patcher.Patch(GetType(Form).GetMethod("WmClose", Members), _
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("EnterClose")), _
                       finalizer:=New HarmonyMethod(GetType(MonoBinding).GetMethod("LeaveClose")))
@@ -178,11 +181,18 @@ Friend NotInheritable Class MonoBinding
     <ThreadStatic()> _
     Private Shared _pushing As HashSet(Of Binding)
 
+    ''' <summary>
+    ''' The bindings whose control's value changed since they last put a value into it or took
+    ''' one from it.
+    ''' </summary>
+    Private Shared ReadOnly _modified As New ConditionalWeakTable(Of Binding, Object)
+
     Public Shared Sub EnterPush(ByVal __instance As Binding)
         If _pushing Is Nothing Then
             _pushing = New HashSet(Of Binding)
         End If
         _pushing.Add(__instance)
+        _modified.Remove(__instance)
     End Sub
 
     Public Shared Sub LeavePush(ByVal __instance As Binding)
@@ -193,7 +203,27 @@ Friend NotInheritable Class MonoBinding
     ''' The .NET Framework's binding takes no change of its control's property that it made itself.
     ''' </summary>
     Public Shared Function NoPullWhilePushing(ByVal __instance As Binding) As Boolean
-        Return _pushing Is Nothing OrElse Not _pushing.Contains(__instance)
+        If _pushing IsNot Nothing AndAlso _pushing.Contains(__instance) Then
+            Return False
+        End If
+        _modified.Remove(__instance)
+        _modified.Add(__instance, __instance)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Mono's binding writes its control's value back whenever the control validates; the .NET
+    ''' Framework's, unless forced, only when the control changed it (or cannot tell of changes).
+    ''' </summary>
+    Public Shared Function PullOnlyModified(ByVal __instance As Binding, ByVal force As Boolean, ByRef __result As Boolean) As Boolean
+        Dim changed As Object = Nothing
+        If force OrElse _modified.TryGetValue(__instance, changed) OrElse __instance.BindableComponent Is Nothing OrElse _
+                TypeDescriptor.GetEvents(__instance.BindableComponent).Find(__instance.PropertyName & "Changed", True) Is Nothing Then
+            _modified.Remove(__instance)
+            Return True
+        End If
+        __result = True
+        Return False
     End Function
 
     ''' <summary>

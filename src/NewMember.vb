@@ -633,17 +633,6 @@ Public Class NewMember
 
             Me.btnUpdateDOB.Enabled = If(Not Me.Presenter.havePermission, False, _viewlevel)
 
-            ' At view level the picker is always read-only, so Update DOB depends on permission
-            ' alone.
-            Me.dtmBirthDate.ReadOnly = _viewlevel OrElse Not Me.Presenter.DOBChangeEnabled
-
-
-            If Me.dtmBirthDate.ReadOnly Then
-                Me.btnUpdateDOB.Enabled = Me.Presenter.havePermission()
-            Else
-                Me.btnUpdateDOB.Enabled = False
-            End If
-
             Me.cboHideReason.ReadOnly = _viewlevel
             Me.txtSpecialNeeds.ReadOnly = _viewlevel
             Me.llbPersonID.Enabled = (Not _viewlevel)
@@ -654,6 +643,17 @@ Public Class NewMember
             'focus fix 9172
             Me.txtFirstName.Focus()
 
+        End If
+
+        ' At view level the picker is always read-only, so Update DOB depends on permission
+        ' alone; at the other levels the picker is locked where a DOB change is not allowed.
+        Me.dtmBirthDate.ReadOnly = _viewlevel OrElse Not Me.Presenter.DOBChangeEnabled
+
+
+        If Me.dtmBirthDate.ReadOnly Then
+            Me.btnUpdateDOB.Enabled = Me.Presenter.havePermission()
+        Else
+            Me.btnUpdateDOB.Enabled = False
         End If
 
     End Sub

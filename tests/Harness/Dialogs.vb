@@ -120,6 +120,34 @@ Public NotInheritable Class Dialogs
     End Sub
 
     ''' <summary>
+    ''' Clicks the control (at point, else in its middle) with the X display's own mouse (Debian's
+    ''' xdotool), as a user's hand would, and lets the program take the press and release.
+    ''' </summary>
+    Public Shared Sub MouseClick(ByVal target As Control, Optional ByVal point As Drawing.Point? = Nothing)
+        Dim spot As Drawing.Point = target.PointToScreen(If(point, New Drawing.Point(target.Width \ 2, target.Height \ 2)))
+        XDoTool("mousemove", CStr(spot.X), CStr(spot.Y), "click", "1")
+    End Sub
+
+    ''' <summary>
+    ''' Types the text on the X display's own keyboard, into whatever holds the focus.
+    ''' </summary>
+    Public Shared Sub KeyboardType(ByVal text As String)
+        XDoTool("type", "--delay", "20", text)
+    End Sub
+
+    Private Shared Sub XDoTool(ByVal ParamArray args As String())
+        Using tool As Process = Process.Start(New ProcessStartInfo("xdotool", String.Join(" ", args.Select(Function(a) """" & a & """"))) With {.UseShellExecute = False})
+            tool.WaitForExit()
+            Assert.True(tool.ExitCode = 0, "xdotool " & String.Join(" ", args) & " failed.")
+        End Using
+        Dim taken As DateTime = DateTime.Now.AddMilliseconds(300)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While DateTime.Now < taken
+    End Sub
+
+    ''' <summary>
     ''' The text of the view's status bar.
     ''' </summary>
     Public Shared Function Status(ByVal view As Control) As String

@@ -63,14 +63,18 @@ Public Class ControlRulesTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A mouse click chooses a toggled radio button of a group with none checked (Mono checks a
+    ''' button that the press gives the focus, before the click), and unchecks it when checked.
+    ''' </summary>
     <Fact>
-    Public Sub AToggledRadioButtonIsUncheckedByAClickOnItWhenChecked()
+    Public Sub AToggledRadioButtonIsChosenByAClickAndUncheckedByAClickOnItWhenChecked()
         Using form As New Form
             Dim plain As New RadioButton
             Dim own As New ToggleRadioButton
             Dim extender As New WICExtender
             Dim group As New Panel
-            Dim other As New Panel
+            Dim other As New Panel With {.Top = 110}
             group.Controls.Add(plain)
             other.Controls.Add(own)
             form.Controls.Add(group)
@@ -79,14 +83,13 @@ Public Class ControlRulesTests
             extender.SetToggle(own, True)
             form.Show()
 
-            plain.PerformClick()
-            own.PerformClick()
+            Dialogs.MouseClick(plain)
+            Dialogs.MouseClick(own)
             Assert.True(plain.Checked)
             Assert.True(own.Checked)
-            Application.DoEvents()
 
-            plain.PerformClick()
-            own.PerformClick()
+            Dialogs.MouseClick(plain)
+            Dialogs.MouseClick(own)
             Assert.False(plain.Checked)
             Assert.False(own.Checked)
         End Using

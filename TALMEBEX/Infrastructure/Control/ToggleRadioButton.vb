@@ -108,6 +108,23 @@ Namespace Infrastructure.Control
             End If
         End Sub
 
+        ''' <summary>
+        ''' Mono checks a radio button that takes the focus while none of its group is checked,
+        ''' also when the focus comes with a mouse press, so OnClick would take that click for a
+        ''' toggle-off; as on the .NET Framework, a press leaves the choice to the click.
+        ''' </summary>
+        Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+            Dim autoCheck As Boolean = Me.AutoCheck
+            If System.Windows.Forms.Control.MouseButtons <> MouseButtons.None Then
+                Me.AutoCheck = False
+            End If
+            Try
+                MyBase.OnEnter(e)
+            Finally
+                Me.AutoCheck = autoCheck
+            End Try
+        End Sub
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             If _readOnly AndAlso (e.KeyCode = Keys.Space OrElse e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.Left OrElse e.KeyCode = Keys.Right) Then
                 e.Handled = True

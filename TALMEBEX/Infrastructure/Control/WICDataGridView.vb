@@ -192,9 +192,15 @@ Namespace Infrastructure.Control
         End Sub
 
         ''' <summary>
-        ''' A click on a cell of another row is ignored while the current row is not valid.
+        ''' A click on a cell of another row is ignored while the current row is not valid. A press
+        ''' on the grid gives it the focus, so that the edit it begins takes the keys: Mono's own
+        ''' select on the press does nothing while the grid's container still counts the grid as
+        ''' its active control after the focus went elsewhere.
         ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            If Not ContainsFocus Then
+                Focus()
+            End If
             If Not _rowValid AndAlso CurrentCell IsNot Nothing Then
                 Dim hit As HitTestInfo = HitTest(e.X, e.Y)
                 If hit.RowIndex >= 0 AndAlso hit.RowIndex <> CurrentCell.RowIndex Then

@@ -156,10 +156,14 @@ Namespace Infrastructure.Control
             End If
         End Sub
 
+        ''' <summary>
+        ''' A button that the press itself checked (Mono checks a radio button that takes the
+        ''' focus while none of its group is checked) was not checked before the press.
+        ''' </summary>
         Private Sub ToggleMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
             Dim entry As Settings = SettingsOf(CType(sender, WinControl))
             entry.Pressed = True
-            entry.PressedWhileChecked = CType(sender, RadioButton).Checked
+            entry.PressedWhileChecked = CType(sender, RadioButton).Checked AndAlso Not entry.JustChecked
         End Sub
 
         Private Sub ToggleKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)

@@ -36,6 +36,41 @@ Namespace Jobs.Members
             Assert.Equal("Reyes-Torres", elena.cFMAliasDeletedList.Single().LastName)
         End Sub
 
+        ''' <summary>
+        ''' A row left unfinished when the focus went elsewhere (a click on the disabled Close) is
+        ''' finished by clicking into its cell and typing; the dialog then closes with the alias.
+        ''' </summary>
+        <Fact>
+        Public Sub FinishesARowAfterTheFocusLeftTheGrid()
+            Dim run As New ProgramRun(0)
+            Dim status As String = Nothing
+            Dialogs.Expect(Of Aliases)( _
+                Sub(view)
+                    Dim grid As DataGridView = Dialogs.Find(Of DataGridView)(view, "grdAliases")
+                    Dialogs.MouseClick(Dialogs.Find(Of Button)(view, "btnAddRow"))
+                    Dialogs.MouseClick(grid, CellMiddle(grid, "colFirstName"))
+                    Dialogs.KeyboardType("Ana")
+                    Dialogs.MouseClick(Dialogs.Find(Of Button)(view, "btnClose"))
+                    status = Dialogs.Status(view)
+                    Dialogs.MouseClick(grid, CellMiddle(grid, "colLastname"))
+                    Dialogs.KeyboardType("Diaz")
+                    Dialogs.MouseClick(grid, CellMiddle(grid, "colSuffix"))
+                    Dialogs.Click(view, "btnClose")
+                End Sub)
+            run.Publish("Aliases")
+
+            Assert.Equal("9001 Last Name is required.", status)
+            Assert.Contains("Ana Diaz", run.Data.CurrentFamilyMember.cFMAliasList.Select(Function(a) a.FirstName & " " & a.LastName))
+        End Sub
+
+        ''' <summary>
+        ''' The middle of the column's cell in the grid's last row.
+        ''' </summary>
+        Private Shared Function CellMiddle(ByVal grid As DataGridView, ByVal column As String) As Drawing.Point
+            Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns(column).Index, grid.Rows.Count - 1, False)
+            Return New Drawing.Point(cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2)
+        End Function
+
     End Class
 
 End Namespace

@@ -1,5 +1,6 @@
 Imports TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities
 Imports TALMEBEX.PopUpModule
+Imports TALMEBEX.Shell
 
 Namespace Jobs.Members
 
@@ -25,22 +26,31 @@ Namespace Jobs.Members
             Assert.Equal("Elena Maria Reyes", String.Join(" ", added.FirstName, added.MiddleName, added.LastName))
         End Sub
 
+        ''' <summary>
+        ''' At view level the fields are read-only and what would change the member stays off, also
+        ''' once the user has clicked through the fields; the family is written back unchanged.
+        ''' </summary>
         <Fact>
         Public Sub ShowsTheMemberReadOnlyAtViewLevel()
             Dim run As New ProgramRun(0)
+            Dim before As String = Program.SaveFamily(run.Root)
             Dim readOnlyFields As Boolean
-            Dim personIDLink As Boolean = True
+            Dim enabled As String = Nothing
             Dialogs.Expect(Of NewMember)( _
                 Sub(view)
                     readOnlyFields = {"txtFirstName", "txtMiddleName", "txtLastName", "txtSuffix", "txtSpecialNeeds", "dtmBirthDate"} _
                         .All(Function(n) Dialogs.Find(Of TextBoxBase)(view, n).ReadOnly)
-                    personIDLink = Dialogs.Find(Of LinkLabel)(view, "llbPersonID").Enabled
+                    For Each field As String In {"txtFirstName", "txtSpecialNeeds", "txtMiddleName"}
+                        Dialogs.MouseClick(Dialogs.Find(Of Control)(view, field))
+                    Next
+                    enabled = String.Join(",", {"llbPersonID", "btnExistingAliases", "btnChangeType"}.Where(Function(n) Dialogs.Find(Of Control)(view, n).Enabled))
                     Dialogs.Click(view, "btnClose")
                 End Sub)
             run.Publish("ExistingMemberPopUp", "True")
 
             Assert.True(readOnlyFields)
-            Assert.False(personIDLink)
+            Assert.Equal("", enabled)
+            Assert.Equal(before, Program.SaveFamily(run.Root))
         End Sub
 
         ''' <summary>
@@ -104,8 +114,6 @@ Namespace Jobs.Members
         Private Shared Sub ChangeBirthDate(ByVal newBirth As Date)
             Dialogs.Expect(Of NewMember)( _
                 Sub(view)
-                    Dim update As Button = Dialogs.Find(Of Button)(view, "btnUpdateDOB")
-                    update.Focus()
                     Dialogs.Click(view, "btnUpdateDOB")
                     Dialogs.TypeText(view, "dtmBirthDate", newBirth.ToShortDateString())
                     Dialogs.Click(view, "btnClose")

@@ -8,13 +8,12 @@ Namespace Jobs.Members
     Friend Module MemberSteps
 
         ''' <summary>
-        ''' Clicks the radio button: it takes the focus and is checked.
+        ''' Clicks the radio button with the mouse.
         ''' </summary>
         Public Sub Choose(ByVal view As Control, ByVal name As String)
             Dim radio As RadioButton = Dialogs.Find(Of RadioButton)(view, name)
             Assert.True(radio.Enabled, name & " is disabled.")
-            radio.Focus()
-            radio.Checked = True
+            Dialogs.MouseClick(radio, New Drawing.Point(6, radio.Height \ 2))
         End Sub
 
         ''' <summary>
