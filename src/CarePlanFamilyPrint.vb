@@ -39,7 +39,7 @@ Public Class CarePlanFamilyPrint
             Return WicDateTimePickerEndDate.Value
         End Get
         Set(ByVal value As DateTime)
-            WicDateTimePickerEndDate.Value = value
+            _endDt = value
         End Set
     End Property
 

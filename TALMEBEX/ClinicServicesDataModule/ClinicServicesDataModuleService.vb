@@ -224,7 +224,6 @@ Namespace ClinicServicesDataModule
             End If
             Dim family As cBenefitFamily = BenefitFamily
             If family IsNot Nothing Then
-                member.BenF_ID = family.ID
                 ' The pop-up adds the member to the family before this call; linking gives the
                 ' member its family (income families, endorser) from now on.
                 family.LinkChildren()

@@ -8,7 +8,7 @@ Namespace CodeController
     ''' the codes of each type in the order of the file. The code types in it: 1 participant
     ''' category, 3 organization (referral) type, 34 breastfeeding status, 116 follow-up, 117 to
     ''' 125 the conditions of risks 341, 342, 346, 348, 349, 351, 352, 358 and 360, 133 sex,
-    ''' 134 race, 135 member type, 156 yes / no, 202 hide reason, 203 orientation.
+    ''' 156 yes / no, 202 hide reason, 203 orientation.
     ''' </summary>
     Public Class CodeService
         Implements ICodeService

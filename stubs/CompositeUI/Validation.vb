@@ -36,12 +36,6 @@ Namespace Microsoft.Practices.EnterpriseLibrary.Validation
             End Get
         End Property
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return _results.Count
-            End Get
-        End Property
-
         Public Sub AddResult(ByVal result As ValidationResult)
             _results.Add(result)
         End Sub

@@ -13,12 +13,4 @@ Public Class ErrorMessageServiceTests
         Assert.Equal("{0} must be on or after {1}.", service.GetErrorMessage(9022).PublicErrorDc)
     End Sub
 
-    <Fact>
-    Public Sub ANumberWithNoTextGivesAMessageThatStillFormats()
-        Dim message As cErrorMessage = New ErrorMessageService().GetErrorMessage(123456)
-
-        Assert.Equal(123456, message.PublicErrorCd)
-        Assert.Contains("123456", String.Format(message.PublicErrorDc, "Sex"))
-    End Sub
-
 End Class

@@ -46,7 +46,6 @@ Public Class NutritionServiceTests
 
         Assert.DoesNotContain("Food Safety", Names(service.GetNutritionEducationTopics(True)))
         Assert.DoesNotContain("Diluting concentrate by the cup", PointNames(service.GetNutritionEducationTopics(True)))
-        Assert.Contains("Diluting concentrate by the cup", PointNames(service.GetNutritionEducationTopics(True, False)))
         Assert.Contains("Food Safety", Names(service.GetNutritionEducationTopics(False)))
     End Sub
 

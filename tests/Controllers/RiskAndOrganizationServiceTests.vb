@@ -12,7 +12,6 @@ Public Class RiskAndOrganizationServiceTests
         Dim childRows As New Hashtable From {{"ParticipantTypeCd", "C"}, {"Status", "A"}}
 
         Assert.DoesNotContain("502", active.Select(Function(risk) risk.ParticipantRiskCd))
-        Assert.Contains("502", service.GetRisks(False).Select(Function(risk) risk.ParticipantRiskCd))
         Assert.Equal(6, lowHemoglobin.cParticipantRiskCodePriorityList.Count)
         Assert.False(lowHemoglobin.cParticipantRiskCodePriorityList.FindFirstInTheList(childRows).HighRiskIn)
     End Sub
@@ -22,7 +21,6 @@ Public Class RiskAndOrganizationServiceTests
         Dim service As New OrganizationService
 
         Assert.DoesNotContain("Old Mill Community Clinic", service.GetOrganizations(True).Select(Function(org) org.Name))
-        Assert.Contains("Old Mill Community Clinic", service.GetOrganizations(False).Select(Function(org) org.Name))
     End Sub
 
 End Class

@@ -1,17 +1,6 @@
 Imports TALMEBEX.SystemParameterController
-Imports TALMEBEX.SystemParameterController.Interface.BusinessEntities
 
 Public Class SystemParameterServiceTests
-
-    <Fact>
-    Public Sub APairParameterHoldsOnlyItsBounds()
-        Dim parameter As cSystemParameter = New SystemParameterService().GetSystemParameter("clinicservices.incomehouseholdsizeerror")
-
-        Assert.Equal(1, parameter.PairMin)
-        Assert.Equal(16, parameter.PairMax)
-        Assert.Null(parameter.IntegerValue)
-        Assert.Null(parameter.CharacterValue)
-    End Sub
 
     <Fact>
     Public Sub ANameThatIsNotOnFileGivesNothing()

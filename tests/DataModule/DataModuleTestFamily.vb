@@ -55,7 +55,6 @@ Namespace DataModule
         Private Function Member(ByVal firstName As String, ByVal ffMemberID As Integer, ByVal born As Date) As cFamilyMember
             Dim result As New cFamilyMember
             result.ID = Guid.NewGuid()
-            result.BenF_ID = Family.ID
             result.FFMemberID = ffMemberID
             result.FirstName = firstName
             result.LastName = "Lopez"

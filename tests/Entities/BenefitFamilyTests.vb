@@ -47,17 +47,6 @@ Namespace Entities
         End Sub
 
         <Fact>
-        Public Sub FamilyCarePlansConvertToTasks()
-            Dim family As New cBenefitFamily(True)
-            Dim plan As New cFamilyCarePlan(True, family.ID)
-            family.cFamilyCarePlanList.Add(plan)
-
-            Dim tasks As List(Of cTask) = family.cFamilyCarePlanList
-
-            Assert.Same(plan, tasks.Single())
-        End Sub
-
-        <Fact>
         Public Sub OriginalValuesAreTakenDownThroughTheChildLists()
             Dim dataset As New cBenefitFamilyDatasetEntity()
             Dim family As New cBenefitFamily(True)

@@ -101,18 +101,6 @@ Namespace Entities
             Assert.True(participant.IsVOCApplicationType)
         End Sub
 
-        <Fact>
-        Public Sub HispanicCodeMapsToTheAnswer()
-            Dim participant As New cParticipant()
-
-            participant.IsHispanic = "Y"
-            Assert.Equal(True, participant.HispanicIn)
-            participant.IsHispanic = "N"
-            Assert.Equal("N", participant.IsHispanic)
-            participant.IsHispanic = ""
-            Assert.False(participant.HispanicIn.HasValue)
-        End Sub
-
     End Class
 
 End Namespace

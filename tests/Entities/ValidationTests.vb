@@ -42,7 +42,7 @@ Namespace Entities
 
             Dim found As WICValidationResult = Results(aliasName).Single()
 
-            Assert.Equal("9005", found.Message)
+            Assert.Equal("9002", found.Message)
             Assert.Equal(New Object() {"First Name", 30}, found.Parameters)
         End Sub
 

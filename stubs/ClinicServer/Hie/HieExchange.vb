@@ -34,11 +34,11 @@ Namespace Hie
         End Sub
 
         ''' <summary>
-        ''' The participant's records of one kind, ready for the HIE screen. The screen shows the
-        ''' anthropometric (not birth) records dated after since, the blood work dated after
-        ''' bloodWorkSince, and the interview records after since; leave them out to show all.
+        ''' The participant's records of one kind, ready for the HIE screen, with no date that they
+        ''' must be shown after (the screen then shows them all).
         ''' </summary>
-        Public Function GetRecords(ByVal participantId As Guid, ByVal hieType As EnumHIETypes, Optional ByVal since As Date = Nothing, Optional ByVal bloodWorkSince As Date = Nothing) As HieRecords
+        Public Function GetRecords(ByVal participantId As Guid, ByVal hieType As EnumHIETypes) As HieRecords
+            Dim since As Date = Nothing
             Select Case hieType
                 Case EnumHIETypes.HealthInformationExchange_BWANTHRO_PART, EnumHIETypes.HealthInformationExchange_BWANTHRO_HPART
                     Dim anthro As DataTable = Read("anthro.tsv", participantId, AnthroColumns)
@@ -53,7 +53,7 @@ Namespace Hie
                     birth.TableName = "BirthAnthro"
                     later.TableName = "Anthro"
                     Dim blood As DataTable = Read("bloodwork.tsv", participantId, BloodWorkColumns)
-                    Return New HieRecords(hieType, Tuple.Create(birth, later, blood), Tuple.Create(since, bloodWorkSince))
+                    Return New HieRecords(hieType, Tuple.Create(birth, later, blood), Tuple.Create(since, since))
                 Case EnumHIETypes.HealthInformationExchange_PROGNANCY
                     Return New HieRecords(hieType, Read("pregnancy.tsv", participantId, PregnancyColumns), since)
                 Case EnumHIETypes.HealthInformationExchange_INTPARENT
@@ -214,18 +214,6 @@ Namespace Hie
         Public ReadOnly Property HIEType() As Byte
             Get
                 Return CByte(_hieType)
-            End Get
-        End Property
-
-        Public ReadOnly Property HIEData() As Object
-            Get
-                Return _data
-            End Get
-        End Property
-
-        Public ReadOnly Property HIEDate() As Object
-            Get
-                Return _date
             End Get
         End Property
 

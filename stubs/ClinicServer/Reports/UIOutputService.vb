@@ -1,6 +1,6 @@
 ' Stand-in for the report server behind IUIOutputService: it prints nothing, it records each
 ' request (report number and parameters) as one line of a log file that a run can read, and says
-' so on standard output.
+' so on standard error (standard output carries the family the start writes back).
 Imports System.IO
 Imports System.Text
 Imports TALMEBEX.UIOutPutController.Interface.Services
@@ -43,7 +43,7 @@ Namespace Reports
             End If
             Dim target As String = LogPath()
             File.AppendAllText(target, String.Join(ControlChars.Tab, cells) & Environment.NewLine, New UTF8Encoding(False))
-            Console.Out.WriteLine("[report server] report " & reportNumber.ToString() & " requested (" & String.Join(", ", cells.Skip(2)) & "); recorded in " & target)
+            Console.Error.WriteLine("[report server] report " & reportNumber.ToString() & " requested (" & String.Join(", ", cells.Skip(2)) & "); recorded in " & target)
         End Sub
 
         Private Shared Function Clean(ByVal value As String) As String

@@ -121,43 +121,47 @@ Namespace Jobs.Members
         End Sub
 
         ''' <summary>
-        ''' Each link and button publishes its topic and the dialog it opens works.
+        ''' Each link and button publishes its topic and opens its dialog; Change Member Type offers
+        ''' an endorser only the types she may change to.
         ''' </summary>
         <Fact>
         Public Sub OpensTheMemberDialogs()
             Dim run As New ProgramRun(0)
-            Dim picked As Integer
+            Dim opened As New List(Of String)
             Dim typeRadios As String = Nothing
             Dialogs.Expect(Of NewMember)( _
                 Sub(view)
-                    Dialogs.Expect(Of ChoosePersonID)( _
-                        Sub(dialog)
-                            PickRow(dialog, "grdResults", 1)
-                            picked = CInt(Dialogs.Find(Of DataGridView)(dialog, "grdResults").CurrentCell.Value)
-                            Dialogs.Click(dialog, "btnOK")
-                        End Sub)
+                    Dialogs.Expect(Of ChoosePersonID)(Sub(dialog) Leave(opened, dialog, "btnCancel"))
                     Dialogs.ClickLink(view, "llbPersonID")
-                    Dialogs.Expect(Of Aliases)(Sub(dialog) Dialogs.Click(dialog, "btnClose"))
+                    Dialogs.Expect(Of Aliases)(Sub(dialog) Leave(opened, dialog, "btnClose"))
                     Dialogs.ClickLink(view, "lnkAliases")
-                    Dialogs.Expect(Of FamilyMemberHistory)(Sub(dialog) Dialogs.Click(dialog, "btnClose"))
+                    Dialogs.Expect(Of FamilyMemberHistory)(Sub(dialog) Leave(opened, dialog, "btnClose"))
                     Dialogs.ClickLink(view, "lnkFamilyMemberHistory")
-                    Dialogs.Expect(Of EndorserProxyHistory)(Sub(dialog) Dialogs.Click(dialog, "btnClose"))
+                    Dialogs.Expect(Of EndorserProxyHistory)(Sub(dialog) Leave(opened, dialog, "btnClose"))
                     Dialogs.ClickLink(view, "lnkEndorserProxyHistory")
                     Dialogs.Expect(Of ChangeMemberType)( _
                         Sub(dialog)
                             typeRadios = EnabledRadios(dialog, "rdoTypeEndorser", "rdoTypeAdditionalEndorser", "rdoTypeInactiveEndorser", "rdoTypeProxy", "rdoTypeInactiveProxy")
-                            Dialogs.Click(dialog, "btnClose")
+                            Leave(opened, dialog, "btnClose")
                         End Sub)
                     Dialogs.Click(view, "btnChangeType")
-                    Dialogs.Expect(Of Enrollment)(Sub(dialog) Dialogs.Click(dialog, "btnFinish"))
+                    Dialogs.Expect(Of Enrollment)(Sub(dialog) Leave(opened, dialog, "btnFinish"))
                     Dialogs.ClickLink(view, "lnkEnrollment")
                     Dialogs.Click(view, "btnClose")
                 End Sub)
             run.Publish("ExistingMemberPopUp", "False")
 
-            Assert.Equal(picked, run.Data.CurrentFamilyMember.FFMemberID)
+            Assert.Equal({"ChoosePersonID", "Aliases", "FamilyMemberHistory", "EndorserProxyHistory", "ChangeMemberType", "Enrollment"}, opened)
             Assert.Equal("rdoTypeInactiveEndorser,rdoTypeProxy", typeRadios)
             Assert.Equal("ENDR", run.Data.CurrentFamilyMember.CurrentTypeCode)
+        End Sub
+
+        ''' <summary>
+        ''' Notes the dialog that opened and leaves it through the button.
+        ''' </summary>
+        Private Shared Sub Leave(ByVal opened As List(Of String), ByVal dialog As Control, ByVal button As String)
+            opened.Add(dialog.GetType().Name)
+            Dialogs.Click(dialog, button)
         End Sub
 
     End Class

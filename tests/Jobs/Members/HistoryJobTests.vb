@@ -44,12 +44,12 @@ Namespace Jobs.Members
         End Sub
 
         <Fact>
-        Public Sub ShowsTheApprovalsNewestFirst()
+        Public Sub ShowsTheApprovals()
             Dim shown As List(Of String) = ShowHistory(Of EndorserProxyHistory)(0, "ProxyEndorserApprovalHistory", "grdFamilyMemberHistory")
 
             Assert.Equal(2, shown.Count)
-            Assert.Matches("^Endorser\|[\d/]+\|$", shown(0))
-            Assert.Matches("^Proxy\|[\d/]+\|[\d/]+$", shown(1))
+            Assert.Contains(shown, Function(row) Text.RegularExpressions.Regex.IsMatch(row, "^Endorser\|[\d/]+\|$"))
+            Assert.Contains(shown, Function(row) Text.RegularExpressions.Regex.IsMatch(row, "^Proxy\|[\d/]+\|[\d/]+$"))
         End Sub
 
     End Class

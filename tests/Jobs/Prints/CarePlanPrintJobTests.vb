@@ -46,12 +46,12 @@ Namespace Jobs.Prints
         End Sub
 
         <Fact>
-        Public Sub OkPrintsTheFamilyCarePlansOfTheRangeSetOnTheView()
+        Public Sub OkPrintsTheFamilyCarePlansOfTheRangeTyped()
             Dim run As New ProgramRun(2)
             Dialogs.Expect(Of CarePlanFamilyPrint)( _
                 Sub(view)
-                    view.StartDate = Date.Today.AddDays(-120)
-                    view.EndDate = Date.Today.AddDays(-100)
+                    Dialogs.TypeText(view, "WicDateTimePickerStartDate", Shown(-120))
+                    Dialogs.TypeText(view, "WicDateTimePickerEndDate", Shown(-100))
                     Dialogs.Click(view, "btnOK")
                 End Sub)
             run.Publish("CareFamilyPlanPrintPopup")

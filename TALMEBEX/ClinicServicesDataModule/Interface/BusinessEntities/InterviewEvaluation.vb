@@ -7,7 +7,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class InterviewEvaluation
         Inherits BusinessEntityBase
 
-        Private _part_ID As Guid
         Private _recordedDt As DateTimeOffset
         Private _healthMedicalTextbox1 As String
         Private _nutritionPracticesTextbox1 As String
@@ -19,15 +18,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Part_ID() As Guid
-            Get
-                Return _part_ID
-            End Get
-            Set(ByVal value As Guid)
-                _part_ID = value
-            End Set
-        End Property
 
         Public Property RecordedDt() As DateTimeOffset
             Get

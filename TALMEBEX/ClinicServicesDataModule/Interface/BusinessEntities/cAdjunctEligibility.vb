@@ -6,7 +6,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cAdjunctEligibility
         Inherits BusinessEntityBase
 
-        Private _part_ID As Guid
         Private _incD_ID As Guid
 
         ''' <summary>
@@ -14,15 +13,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Part_ID() As Guid
-            Get
-                Return _part_ID
-            End Get
-            Set(ByVal value As Guid)
-                _part_ID = value
-            End Set
-        End Property
 
         Public Property IncD_ID() As Guid
             Get

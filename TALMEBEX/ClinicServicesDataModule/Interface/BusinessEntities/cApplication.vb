@@ -19,7 +19,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _vOCBenefitEndDt As DateTimeOffset?
         Private _participant As cParticipant
         Private _cCertificationList As New ClientList(Of cCertification)
-        Private _cCertificationDeletedList As New ClientList(Of cCertification)
         Private _cParticipantStatusList As New ClientList(Of cParticipantStatus)
 
         ''' <summary>
@@ -113,15 +112,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        Public Property cCertificationDeletedList() As ClientList(Of cCertification)
-            Get
-                Return _cCertificationDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cCertification))
-                _cCertificationDeletedList = If(value, New ClientList(Of cCertification))
-            End Set
-        End Property
-
         Public Property cParticipantStatusList() As ClientList(Of cParticipantStatus)
             Get
                 Return _cParticipantStatusList
@@ -150,7 +140,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Friend Sub LinkTo(ByVal participant As cParticipant)
             _participant = participant
-            For Each certification As cCertification In _cCertificationList.Concat(_cCertificationDeletedList)
+            For Each certification As cCertification In _cCertificationList
                 certification.LinkTo(Me)
             Next
         End Sub

@@ -9,7 +9,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cAppointment
         Inherits BusinessEntityBase
 
-        Private _benF_ID As Guid
         Private _appointmentTypeCd As String
         Private _cAppointmentParticipantList As New ClientList(Of cAppointmentParticipant)
         Private _cAppointmentParticipantDeletedList As New ClientList(Of cAppointmentParticipant)
@@ -19,15 +18,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property BenF_ID() As Guid
-            Get
-                Return _benF_ID
-            End Get
-            Set(ByVal value As Guid)
-                _benF_ID = value
-            End Set
-        End Property
 
         Public Property AppointmentTypeCd() As String
             Get

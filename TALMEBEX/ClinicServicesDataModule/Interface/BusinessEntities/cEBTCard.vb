@@ -6,9 +6,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cEBTCard
         Inherits BusinessEntityBase
 
-        Private _incF_ID As Guid
         Private _statusCd As String
-        Private _issueDt As DateTimeOffset?
         Private _deactivatedDt As DateTimeOffset?
 
         ''' <summary>
@@ -17,30 +15,12 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Public Sub New()
         End Sub
 
-        Public Property IncF_ID() As Guid
-            Get
-                Return _incF_ID
-            End Get
-            Set(ByVal value As Guid)
-                _incF_ID = value
-            End Set
-        End Property
-
         Public Property StatusCd() As String
             Get
                 Return _statusCd
             End Get
             Set(ByVal value As String)
                 _statusCd = value
-            End Set
-        End Property
-
-        Public Property IssueDt() As DateTimeOffset?
-            Get
-                Return _issueDt
-            End Get
-            Set(ByVal value As DateTimeOffset?)
-                _issueDt = value
             End Set
         End Property
 

@@ -44,7 +44,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <RequiredValueValidator(9001, "First Name"), StringLengthValidator(30, 9005, "First Name")>
+        <RequiredValueValidator(9001, "First Name"), StringLengthValidator(30, 9002, "First Name")>
         Public Property FirstName() As String
             Get
                 Return _firstName
@@ -54,7 +54,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <StringLengthValidator(30, 9005, "Middle Name")>
+        <StringLengthValidator(30, 9002, "Middle Name")>
         Public Property MiddleName() As String
             Get
                 Return _middleName
@@ -64,7 +64,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <RequiredValueValidator(9001, "Last Name"), StringLengthValidator(30, 9005, "Last Name")>
+        <RequiredValueValidator(9001, "Last Name"), StringLengthValidator(30, 9002, "Last Name")>
         Public Property LastName() As String
             Get
                 Return _lastName
@@ -74,7 +74,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <StringLengthValidator(10, 9005, "Suffix")>
+        <StringLengthValidator(10, 9002, "Suffix")>
         Public Property LastNameSuffix() As String
             Get
                 Return _lastNameSuffix

@@ -51,15 +51,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             _benF_ID = benefitFamilyID
         End Sub
 
-        Public Property BenF_ID() As Guid
-            Get
-                Return _benF_ID
-            End Get
-            Set(ByVal value As Guid)
-                _benF_ID = value
-            End Set
-        End Property
-
         Public Property FFMemberID() As Integer
             Get
                 Return _fFMemberID
@@ -78,7 +69,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <RequiredValueValidator(9001, "First Name"), StringLengthValidator(30, 9005, "First Name")>
+        <RequiredValueValidator(9001, "First Name"), StringLengthValidator(30, 9002, "First Name")>
         Public Property FirstName() As String
             Get
                 Return _firstName
@@ -88,7 +79,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <StringLengthValidator(30, 9005, "Middle Name")>
+        <StringLengthValidator(30, 9002, "Middle Name")>
         Public Property MiddleName() As String
             Get
                 Return _middleName
@@ -98,7 +89,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <RequiredValueValidator(9001, "Last Name"), StringLengthValidator(30, 9005, "Last Name")>
+        <RequiredValueValidator(9001, "Last Name"), StringLengthValidator(30, 9002, "Last Name")>
         Public Property LastName() As String
             Get
                 Return _lastName
@@ -108,7 +99,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <StringLengthValidator(10, 9005, "Suffix")>
+        <StringLengthValidator(10, 9002, "Suffix")>
         Public Property LastNameSuffix() As String
             Get
                 Return _lastNameSuffix
@@ -160,7 +151,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <StringLengthValidator(255, 9005, "Special Needs")>
+        <StringLengthValidator(255, 9002, "Special Needs")>
         Public Property SpecialNeeds() As String
             Get
                 Return _specialNeeds

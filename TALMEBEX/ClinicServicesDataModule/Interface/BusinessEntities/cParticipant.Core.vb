@@ -54,7 +54,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Friend Sub LinkTo(ByVal familyMember As cFamilyMember)
             _familyMember = familyMember
-            For Each application As cApplication In cApplicationList.Concat(cApplicationDeletedList)
+            For Each application As cApplication In cApplicationList
                 application.LinkTo(Me)
             Next
         End Sub

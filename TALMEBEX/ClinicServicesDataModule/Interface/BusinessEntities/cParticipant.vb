@@ -30,7 +30,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         Private _modifiedDt As DateTimeOffset?
         Private _cParticipantTypeList As New ClientList(Of cParticipantType)
         Private _cApplicationList As New ClientList(Of cApplication)
-        Private _cApplicationDeletedList As New ClientList(Of cApplication)
         Private _cParticipantRaceList As New ClientList(Of cParticipantRace)
         Private _cParticipantRaceDeletedList As New ClientList(Of cParticipantRace)
         Private _cParticipantIncFamilyList As New ClientList(Of cParticipantIncFamily)
@@ -97,7 +96,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <StringLengthValidator(50, 9005, "Sex - Other")>
+        <StringLengthValidator(50, 9002, "Sex - Other")>
         Public Property OtherGender() As String
             Get
                 Return _otherGender
@@ -107,7 +106,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Set
         End Property
 
-        <StringLengthValidator(50, 9005, "Orientation - Other")>
+        <StringLengthValidator(50, 9002, "Orientation - Other")>
         Public Property OtherOrientation() As String
             Get
                 Return _otherOrientation
@@ -251,15 +250,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
             Set(ByVal value As ClientList(Of cApplication))
                 _cApplicationList = If(value, New ClientList(Of cApplication))
-            End Set
-        End Property
-
-        Public Property cApplicationDeletedList() As ClientList(Of cApplication)
-            Get
-                Return _cApplicationDeletedList
-            End Get
-            Set(ByVal value As ClientList(Of cApplication))
-                _cApplicationDeletedList = If(value, New ClientList(Of cApplication))
             End Set
         End Property
 

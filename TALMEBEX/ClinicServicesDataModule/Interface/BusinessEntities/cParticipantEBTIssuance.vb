@@ -8,7 +8,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cParticipantEBTIssuance
         Inherits BusinessEntityBase
 
-        Private _part_ID As Guid
         Private _sFI_ID As Guid
         Private _createDt As DateTimeOffset?
         Private _createDtAsSaved As DateTimeOffset?
@@ -26,15 +25,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Part_ID() As Guid
-            Get
-                Return _part_ID
-            End Get
-            Set(ByVal value As Guid)
-                _part_ID = value
-            End Set
-        End Property
 
         Public Property SFI_ID() As Guid
             Get

@@ -6,7 +6,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cParticipantRetrieval
         Inherits BusinessEntityBase
 
-        Private _part_ID As Guid
         Private _insertDt As DateTimeOffset
         Private _lAIDClinicID As String
         Private _fFFamilyID As Integer
@@ -19,15 +18,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Part_ID() As Guid
-            Get
-                Return _part_ID
-            End Get
-            Set(ByVal value As Guid)
-                _part_ID = value
-            End Set
-        End Property
 
         Public Property InsertDt() As DateTimeOffset
             Get

@@ -6,7 +6,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cParticipantSanction
         Inherits BusinessEntityBase
 
-        Private _part_ID As Guid
         Private _beginDt As DateTimeOffset
         Private _endDt As DateTimeOffset
 
@@ -15,15 +14,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Part_ID() As Guid
-            Get
-                Return _part_ID
-            End Get
-            Set(ByVal value As Guid)
-                _part_ID = value
-            End Set
-        End Property
 
         Public Property BeginDt() As DateTimeOffset
             Get

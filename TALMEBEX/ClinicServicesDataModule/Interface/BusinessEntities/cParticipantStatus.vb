@@ -3,7 +3,7 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     ''' <summary>
     ''' A WIC status of a participant's application (P pending, A active, T terminated, D
     ''' disqualified) with the reason for the change. Status, Reason and InsertUserName hold the
-    ''' descriptions and the staff name that the data module fills for display.
+    ''' descriptions and the staff name for display, as the record is loaded with the family.
     ''' </summary>
     Public Class cParticipantStatus
         Inherits BusinessEntityBase

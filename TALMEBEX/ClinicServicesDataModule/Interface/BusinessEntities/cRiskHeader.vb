@@ -8,7 +8,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cRiskHeader
         Inherits BusinessEntityBase
 
-        Private _part_ID As Guid
         Private _recordedDt As DateTimeOffset
         Private _cRiskDetList As New ClientList(Of cRiskDet)
 
@@ -17,15 +16,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Part_ID() As Guid
-            Get
-                Return _part_ID
-            End Get
-            Set(ByVal value As Guid)
-                _part_ID = value
-            End Set
-        End Property
 
         Public Property RecordedDt() As DateTimeOffset
             Get

@@ -7,7 +7,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
     Public Class cSerializedInventoryItemIssued
         Inherits BusinessEntityBase
 
-        Private _part_ID As Guid
         Private _itemTypeCd As String
         Private _issueDt As DateTimeOffset
         Private _returnDt As DateTimeOffset?
@@ -17,15 +16,6 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
         ''' </summary>
         Public Sub New()
         End Sub
-
-        Public Property Part_ID() As Guid
-            Get
-                Return _part_ID
-            End Get
-            Set(ByVal value As Guid)
-                _part_ID = value
-            End Set
-        End Property
 
         Public Property ItemTypeCd() As String
             Get
