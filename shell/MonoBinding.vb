@@ -12,7 +12,9 @@ Imports HarmonyLib
 ''' parent source is set; a currency manager whose list has items is on its first item before
 ''' the list's listeners see it; a binding source's AddNew makes the new item its current one; a
 ''' binding source whose list does not tell of changes to its items tells of a value written
-''' into its current item through the item's properties (ListChanged, ItemChanged); a binding
+''' into its current item through the item's properties (ListChanged, ItemChanged,
+''' CurrentItemChanged); a binding hooks its control's change event by the name of the property
+''' found, whatever case the binding gives it; a binding
 ''' does not write back the value it is putting into its control, and on validation writes back
 ''' only a value that its control changed; a modal form that closes does
 ''' not validate its controls (which would write each one back into its record); and a form
@@ -50,6 +52,8 @@ Friend NotInheritable Class MonoBinding
                       finalizer:=New HarmonyMethod(GetType(MonoBinding).GetMethod("LeavePush")))
         patcher.Patch(GetType(Binding).GetMethod("ControlPropertyChangedHandler", Members), _
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("NoPullWhilePushing")))
+        patcher.Patch(GetType(Binding).GetMethod("GetPropertyChangedEvent", Members), _
+                      prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("ChangedEventOfTheProperty")))
         patcher.Patch(GetType(Binding).GetMethod("PullData", Members, Nothing, New Type() {GetType(Boolean)}, Nothing), _
                       prefix:=New HarmonyMethod(GetType(MonoBinding).GetMethod("PullOnlyModified")))
         patcher.Patch(GetType(Form).GetMethod("WmClose", Members), _
@@ -119,8 +123,8 @@ Friend NotInheritable Class MonoBinding
 
     ''' <summary>
     ''' The .NET Framework's binding source watches its current item's properties when its list
-    ''' does not raise item changes, and raises ItemChanged for a value written into it; the
-    ''' dialogs validate on that event.
+    ''' does not raise item changes, and raises ItemChanged and CurrentItemChanged for a value
+    ''' written into it; the dialogs validate on the one and unlock fields on the other.
     ''' </summary>
     Public Shared Sub WatchCurrentItem(ByVal __instance As BindingSource)
         _watches.GetValue(__instance, Function(source) New CurrentItemWatch(source)).Follow()
@@ -128,7 +132,8 @@ Friend NotInheritable Class MonoBinding
 
     ''' <summary>
     ''' Listens to the value changes of a binding source's current item and raises ItemChanged at
-    ''' the source's position for them; follows the source to its new current item.
+    ''' the source's position and CurrentItemChanged for them; follows the source to its new
+    ''' current item.
     ''' </summary>
     Private NotInheritable Class CurrentItemWatch
 
@@ -170,6 +175,7 @@ Friend NotInheritable Class MonoBinding
         Private Sub ItemValueChanged(ByVal sender As Object, ByVal e As EventArgs)
             If sender Is _item Then
                 _source.ResetItem(_source.Position)
+                GetType(BindingSource).GetMethod("OnCurrentItemChanged", Members).Invoke(_source, New Object() {EventArgs.Empty})
             End If
         End Sub
 
@@ -210,6 +216,20 @@ Friend NotInheritable Class MonoBinding
         _modified.Add(__instance, __instance)
         Return True
     End Function
+
+    ''' <summary>
+    ''' Mono's binding looks for its control's change event under the property name as the binding
+    ''' spells it ("nullableDateonly"); the .NET Framework's under the name of the property found.
+    ''' </summary>
+    Public Shared Sub ChangedEventOfTheProperty(ByVal o As Object, ByRef property_name As String)
+        If o Is Nothing OrElse String.IsNullOrEmpty(property_name) Then
+            Return
+        End If
+        Dim found As PropertyDescriptor = TypeDescriptor.GetProperties(o).Find(property_name, True)
+        If found IsNot Nothing Then
+            property_name = found.Name
+        End If
+    End Sub
 
     ''' <summary>
     ''' Mono's binding writes its control's value back whenever the control validates; the .NET

@@ -135,16 +135,31 @@ Public NotInheritable Class Dialogs
         XDoTool("type", "--delay", "20", text)
     End Sub
 
+    ''' <summary>
+    ''' Presses the key (xdotool's name for it, such as Return) on the X display's own keyboard,
+    ''' then clicks the control in its middle; the dialog's own message loop takes both, in that
+    ''' order, once the script has returned: under Mono only that loop, not Application.DoEvents,
+    ''' lets the form pre-process a dialog key.
+    ''' </summary>
+    Public Shared Sub PressKeyThenClick(ByVal key As String, ByVal target As Control)
+        Dim spot As Drawing.Point = target.PointToScreen(New Drawing.Point(target.Width \ 2, target.Height \ 2))
+        SendToDisplay("key", key, "mousemove", CStr(spot.X), CStr(spot.Y), "click", "1")
+    End Sub
+
     Private Shared Sub XDoTool(ByVal ParamArray args As String())
-        Using tool As Process = Process.Start(New ProcessStartInfo("xdotool", String.Join(" ", args.Select(Function(a) """" & a & """"))) With {.UseShellExecute = False})
-            tool.WaitForExit()
-            Assert.True(tool.ExitCode = 0, "xdotool " & String.Join(" ", args) & " failed.")
-        End Using
+        SendToDisplay(args)
         Dim taken As DateTime = DateTime.Now.AddMilliseconds(300)
         Do
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop While DateTime.Now < taken
+    End Sub
+
+    Private Shared Sub SendToDisplay(ByVal ParamArray args As String())
+        Using tool As Process = Process.Start(New ProcessStartInfo("xdotool", String.Join(" ", args.Select(Function(a) """" & a & """"))) With {.UseShellExecute = False})
+            tool.WaitForExit()
+            Assert.True(tool.ExitCode = 0, "xdotool " & String.Join(" ", args) & " failed.")
+        End Using
     End Sub
 
     ''' <summary>

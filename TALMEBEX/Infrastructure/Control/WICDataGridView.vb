@@ -212,9 +212,13 @@ Namespace Infrastructure.Control
 
         ''' <summary>
         ''' The keys that would take the user to another row do nothing while the current row is
-        ''' not valid; moving within the row still works.
+        ''' not valid; moving within the row still works. Enter first ends the cell's edit, so the
+        ''' row is judged on the value taken.
         ''' </summary>
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+            If e.KeyCode = Keys.Enter AndAlso IsCurrentCellInEditMode Then
+                EndEdit()
+            End If
             If Not _rowValid AndAlso CurrentCell IsNot Nothing AndAlso LeavesRow(e) Then
                 Return True
             End If

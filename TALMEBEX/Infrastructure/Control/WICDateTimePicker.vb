@@ -56,6 +56,12 @@ Namespace Infrastructure.Control
         Public Event ValidDateEntered As EventHandler
         Public Event InvalidDateEntered As EventHandler
         Public Event IncompleteDateEntered As EventHandler
+        ''' <summary>
+        ''' Raised when the date held changes, so that a binding of NullableDateOnly or
+        ''' NullableOffset writes back only a date that changed, as a text box's Text binding does.
+        ''' </summary>
+        Public Event NullableDateOnlyChanged As EventHandler
+        Public Event NullableOffsetChanged As EventHandler
 
         Private Const DefaultFormat As String = "MM/dd/yyyy"
         Private Shared ReadOnly Separators As Char() = {"/"c, "-"c, "."c, " "c}
@@ -588,8 +594,7 @@ Namespace Infrastructure.Control
                     TakeDate(entered)
                     ShowText(DisplayText(_value))
                 Case EntryState.Blank
-                    _value = Nothing
-                    _offset = Nothing
+                    HoldValue(Nothing, Nothing)
                 Case Else
                     If _suppressValidation Then
                         ShowText(DisplayText(_value))
@@ -627,8 +632,20 @@ Namespace Infrastructure.Control
             If _useTime Then
                 entered = entered.Add(If(_value, Date.Now).TimeOfDay)
             End If
-            _value = entered
-            _offset = Nothing
+            HoldValue(entered, Nothing)
+        End Sub
+
+        ''' <summary>
+        ''' Holds the date and offset, and tells of the change when they differ from those held.
+        ''' </summary>
+        Private Sub HoldValue(ByVal value As Date?, ByVal offset As TimeSpan?)
+            Dim changed As Boolean = Not Nullable.Equals(value, _value) OrElse Not Nullable.Equals(offset, _offset)
+            _value = value
+            _offset = offset
+            If changed Then
+                RaiseEvent NullableDateOnlyChanged(Me, EventArgs.Empty)
+                RaiseEvent NullableOffsetChanged(Me, EventArgs.Empty)
+            End If
         End Sub
 
         ''' <summary>
@@ -694,8 +711,7 @@ Namespace Infrastructure.Control
             If Nullable.Equals(value, _value) AndAlso Nullable.Equals(offset, _offset) AndAlso text = Me.Text AndAlso Not _entryPending Then
                 Return
             End If
-            _value = value
-            _offset = offset
+            HoldValue(value, offset)
             _entryPending = False
             _incompleteDate = False
             Unmark()

@@ -22,6 +22,7 @@ Namespace Infrastructure.Layout
             Me.lblBaseStatus.TextAlign = ContentAlignment.MiddleLeft
             Me.barBaseStatus.Items.Add(Me.lblBaseStatus)
             Me.barBaseStatus.SizingGrip = False
+            Me.barBaseStatus.MinimumSize = New Size(0, 22)
             Me.barBaseStatus.Dock = DockStyle.Bottom
             Me.barBaseStatus.Name = "barBaseStatus"
             Me.lblModifiedUser.AutoSize = True

@@ -38,7 +38,8 @@ Namespace Jobs.Members
 
         ''' <summary>
         ''' A row left unfinished when the focus went elsewhere (a click on the disabled Close) is
-        ''' finished by clicking into its cell and typing; the dialog then closes with the alias.
+        ''' finished by clicking into its cell and typing; Return takes that cell's edit, and one
+        ''' click on Close then closes the dialog with the alias.
         ''' </summary>
         <Fact>
         Public Sub FinishesARowAfterTheFocusLeftTheGrid()
@@ -54,8 +55,7 @@ Namespace Jobs.Members
                     status = Dialogs.Status(view)
                     Dialogs.MouseClick(grid, CellMiddle(grid, "colLastname"))
                     Dialogs.KeyboardType("Diaz")
-                    Dialogs.MouseClick(grid, CellMiddle(grid, "colSuffix"))
-                    Dialogs.Click(view, "btnClose")
+                    Dialogs.PressKeyThenClick("Return", Dialogs.Find(Of Button)(view, "btnClose"))
                 End Sub)
             run.Publish("Aliases")
 

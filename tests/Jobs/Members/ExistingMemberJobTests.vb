@@ -40,7 +40,7 @@ Namespace Jobs.Members
                 Sub(view)
                     readOnlyFields = {"txtFirstName", "txtMiddleName", "txtLastName", "txtSuffix", "txtSpecialNeeds", "dtmBirthDate"} _
                         .All(Function(n) Dialogs.Find(Of TextBoxBase)(view, n).ReadOnly)
-                    For Each field As String In {"txtFirstName", "txtSpecialNeeds", "txtMiddleName"}
+                    For Each field As String In {"txtFirstName", "dtmBirthDate", "txtSpecialNeeds", "txtMiddleName"}
                         Dialogs.MouseClick(Dialogs.Find(Of Control)(view, field))
                     Next
                     enabled = String.Join(",", {"llbPersonID", "btnExistingAliases", "btnChangeType"}.Where(Function(n) Dialogs.Find(Of Control)(view, n).Enabled))

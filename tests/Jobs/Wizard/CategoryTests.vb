@@ -32,6 +32,24 @@ Namespace Jobs.Wizard
         End Sub
 
         ''' <summary>
+        ''' Miscarriage is locked until a woman's category is chosen, then takes a click.
+        ''' </summary>
+        <Fact>
+        Public Sub TakesAMiscarriageOnceTheCategoryIsChosen()
+            Dim run As New ProgramRun(4)
+            Dialogs.Expect(Of ParticipantCategory)( _
+                Sub(view)
+                    WizardSteps.Pick(view, "cboCategory", "N")
+                    Dialogs.MouseClick(Dialogs.Find(Of Control)(view, "chkMiscarriage"))
+                    Dialogs.MouseClick(Dialogs.Find(Of Control)(view, "btnNext"))
+                End Sub)
+
+            run.Publish("Particpant Category")
+
+            Assert.True(run.Data.CurrentFamilyMember.cParticipantList(0).MiscarriageIn)
+        End Sub
+
+        ''' <summary>
         ''' Daniel is an infant, Camila a child, Elena a woman.
         ''' </summary>
         <Fact>
