@@ -140,8 +140,8 @@ Public Class AliasesPresenter
         'Validate the List.
         Dim isvalid As Boolean = True
         Dim isError As Boolean
-        ' Stops at the first alias with a blank first name, so only one error is shown. An empty
-        ' alias list returns True.
+        ' Stops at the first alias with a blank first or last name, so only one error is shown. An
+        ' empty alias list returns True.
         For Each item As cFMAlias In FamilyMember.cFMAliasList
 
             ' Only Nothing or an empty string fails here; a name of spaces passes.
@@ -155,7 +155,7 @@ Public Class AliasesPresenter
                 Exit For
             End If
 
-            If String.IsNullOrEmpty(item.FirstName) AndAlso Not isError Then
+            If String.IsNullOrEmpty(item.LastName) AndAlso Not isError Then
                 'error message required
                 xXVar = oErrorService.GetErrorMessage(9001)
                 xXVar.PublicErrorDc = String.Format(xXVar.PublicErrorDc, "Last Name")

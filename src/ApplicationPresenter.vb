@@ -320,6 +320,7 @@ Public Class ApplicationPresenter
                 Dim ErrorMessage As cErrorMessage = errorService.GetErrorMessage(Convert.ToInt32(result.Message))
                 ErrorMessage.PublicErrorDc = String.Format(ErrorMessage.PublicErrorDc, result.Parameters)
                 View.SetStatusBarError(ErrorMessage.PublicErrorCd.ToString() + " " + ErrorMessage.PublicErrorDc)
+                Return_Value = True
                 Exit For
             Next
         End If
@@ -334,10 +335,11 @@ Public Class ApplicationPresenter
                 Dim ErrorMessage As cErrorMessage = errorService.GetErrorMessage(10040)
                 ErrorMessage.PublicErrorDc = String.Format(ErrorMessage.PublicErrorDc)
                 View.SetStatusBarError(ErrorMessage.PublicErrorCd.ToString() + " " + ErrorMessage.PublicErrorDc)
+                Return_Value = True
             End If
         End If
 
-        Return msg.Length = 0
+        Return msg.Length = 0 AndAlso Not Return_Value
     End Function
 
     Public Sub ParticipantCategoryPopUp()

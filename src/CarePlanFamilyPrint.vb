@@ -39,7 +39,7 @@ Public Class CarePlanFamilyPrint
             Return WicDateTimePickerEndDate.Value
         End Get
         Set(ByVal value As DateTime)
-            _endDt = value
+            Me.WicDateTimePickerEndDate.Value = value
         End Set
     End Property
 

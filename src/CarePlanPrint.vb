@@ -83,7 +83,7 @@ Public Class CarePlanPrint
 
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

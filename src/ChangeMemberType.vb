@@ -128,7 +128,7 @@ Public Class ChangeMemberType
 
 
         ' Inactive Proxy is offered only to a current proxy that has a type code.
-        If _presenter.FamilyMember.IsProxy = False OrElse _presenter.FamilyMember.CurrentTypeCode Is Nothing Then
+        If _presenter.FamilyMember.IsProxy = False OrElse String.IsNullOrEmpty(_presenter.FamilyMember.CurrentTypeCode) Then
             rdoTypeInactiveProxy.Enabled = False
         End If
 

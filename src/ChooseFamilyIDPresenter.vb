@@ -76,9 +76,11 @@ Public Class ChooseFamilyIDPresenter
     Public Function RemoveFFID(ByVal family As ClinicServicesDataModule.Interface.BusinessEntities.Custom.cClinicRosterFamily) As Boolean
         Dim result As Boolean
 
-        ' The item is recorded as deleted before it leaves the active list, and the whole roster
-        ' is sent in one call.
-        Me._rosterEntity.cClinicRosterFamilyDeletedList.Add(family)
+        ' The item is recorded as deleted once, before it leaves the active list, and the whole
+        ' roster is sent in one call.
+        If Not Me._rosterEntity.cClinicRosterFamilyDeletedList.Contains(family) Then
+            Me._rosterEntity.cClinicRosterFamilyDeletedList.Add(family)
+        End If
         Me._rosterEntity.cClinicRosterFamilyList.Remove(family)
         result = (Me._clinicService.SaveRosterFamilyIds(Me._datamodule.CurrentFamilyClinicID, Me._translator.Translate(Of TALMEBEX.Services.ClinicServices.BusinessObjects.FamilyRosterDatasetEntity)(Me._rosterEntity)) IsNot Nothing)
 

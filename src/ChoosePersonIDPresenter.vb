@@ -73,7 +73,9 @@ Public Class ChoosePersonIDPresenter
     Public Function RemoveFFID(ByVal member As ClinicServicesDataModule.Interface.BusinessEntities.Custom.cClinicRosterMember) As Boolean
         Dim result As Boolean
 
-        Me._rosterEntity.cClinicRosterMemberDeletedList.Add(member)
+        If Not Me._rosterEntity.cClinicRosterMemberDeletedList.Contains(member) Then
+            Me._rosterEntity.cClinicRosterMemberDeletedList.Add(member)
+        End If
         Me._rosterEntity.cClinicRosterMemberList.Remove(member)
 
         result = (Me._clinicService.SaveRosterMemberIds(Me._datamodule.CurrentFamilyClinicID, Me._translator.Translate(Of TALMEBEX.Services.ClinicServices.BusinessObjects.MemberRosterDatasetEntity)(Me._rosterEntity)) IsNot Nothing)

@@ -127,12 +127,12 @@ Public Class CopyCompletedFamilyNtrnEduPresenter
     Public Sub CopyCompletedNtrEdus(ByVal selectedList As ClientList(Of cParticipant))
         Dim ptList As New List(Of cNutritionEducationTopicReadOnly)
         Dim pstList As New List(Of cNutritionEducationSubTopicReadOnly)
-        Dim cpts As New List(Of cNutritionEducationCounselingPointReadOnly)
 
         Dim cNtrEd As cCompletedNtrEd
 
         For Each f As cParticipant In selectedList
             Dim pamphlets As New List(Of cNutritionEducationPamphletReadOnly)
+            Dim cpts As New List(Of cNutritionEducationCounselingPointReadOnly)
             If f.CurrentParticipantType IsNot Nothing Then
                 ' Goes through the default property, so this list is empty when the data module's
                 ' current participant has no type, even if f has one.
@@ -144,7 +144,7 @@ Public Class CopyCompletedFamilyNtrnEduPresenter
                             pstList = pt.cNutritionEducationSubTopicReadOnlyList
                             If pstList.Count > 0 Then
                                 For i As Integer = 0 To pstList.Count - 1
-                                    cpts = pstList(i).cNutritionEducationCounselingPointReadOnlyList
+                                    cpts.AddRange(pstList(i).cNutritionEducationCounselingPointReadOnlyList)
                                 Next
                             End If
                             If pt.cNutritionEducationPamphletReadOnlyList.Count > 0 Then

@@ -15,7 +15,7 @@ Imports TALMEBEX.LoginController.Interface.Services
 ''' <summary>
 ''' Presenter for copying nutrition goals. At individual level it copies one participant's three
 ''' goals into new plans for the selected participants and fills in the summaries. At family level
-''' it copies the family goals into new family plans.
+''' it copies the family goals into one new family plan.
 ''' </summary>
 Public Class CopyNutritionEducationGoalsPresenter
     Inherits Presenter(Of ICopyNutritionEducationGoals)
@@ -168,7 +168,7 @@ Public Class CopyNutritionEducationGoalsPresenter
                     Dim participantCarePlan As New cParticipantCarePlan(True, part.ID)
                     participantCarePlan.InsertDt = DateTime.UtcNow
                     participantCarePlan.InsertStfpID = GetUserId()
-                    participantCarePlan.ModifyStfpID = Guid.NewGuid
+                    participantCarePlan.ModifyStfpID = GetUserId()
                     ' The summaries are built before the new plan is added below. CreateSubjective
                     ' therefore reads the participant's latest earlier plan and never the one
                     ' being created.
@@ -183,17 +183,18 @@ Public Class CopyNutritionEducationGoalsPresenter
                     participantCarePlan.Goal3 = _copypart.Goal3
                     part.cParticipantCarePlanList.Add(participantCarePlan)
                 ElseIf WorkItem.State(StateName.LevelType) = StateName.Family Then
-                    ' Each selected participant adds its own family plan under the same family ID.
-                    ' Selecting three members therefore adds three family plans with the same
-                    ' goals. Only the goals are copied at this level; no summaries are built.
+                    ' The first selected participant adds the family plan under the family ID and
+                    ' the loop ends, so selecting three members still adds one family plan. Only
+                    ' the goals are copied at this level; no summaries are built.
                     Dim carePlan As New cFamilyCarePlan(True, _datamodule.BenefitFamily.ID)
                     carePlan.InsertDt = DateTime.UtcNow
                     carePlan.InsertStfpID = GetUserId()
-                    carePlan.ModifyStfpID = Guid.NewGuid
+                    carePlan.ModifyStfpID = GetUserId()
                     carePlan.Goal1 = _copyfamily.Goal1
                     carePlan.Goal2 = _copyfamily.Goal2
                     carePlan.Goal3 = _copyfamily.Goal3
                     _datamodule.BenefitFamily.cFamilyCarePlanList.Add(carePlan)
+                    Exit For
                 End If
             End If
         Next
@@ -314,7 +315,7 @@ Public Class CopyNutritionEducationGoalsPresenter
 
 
                     If part.CurrentPregnancy.PrePregnancyBMI IsNot Nothing Then
-                        val &= "Pre-pregnancy BMI: " & part.CurrentPregnancy.PrePregnancyBMI.Value.ToString & " lbs" & vbCrLf
+                        val &= "Pre-pregnancy BMI: " & part.CurrentPregnancy.PrePregnancyBMI.Value.ToString & vbCrLf
                     End If
 
                 End If
@@ -536,15 +537,14 @@ Public Class CopyNutritionEducationGoalsPresenter
                             If header2pirage.UnadjustedPercentile IsNot Nothing Then val &= "Head Circumference: " & Decimal.Round(CDec(header2pirage.UnadjustedPercentile.Value), 1).ToString & " Percentile" & vbCrLf
                         End If
                     End If
-                    ' AgeInMonths picks the chart. From 24 months, BMI-for-age is used, and both
-                    ' BMIAges and WeightHeights must be non-empty. Under 24 months,
-                    ' weight-for-length is used. The height percentile is labelled Length under 24
-                    ' months and Stature from 24.
+                    ' AgeInMonths picks the chart. From 24 months, BMI-for-age is used, and BMIAges
+                    ' must be non-empty. Under 24 months, weight-for-length is used. The height
+                    ' percentile is labelled Length under 24 months and Stature from 24.
                     If participantAge >= 24 Then
                         If part.BMIAges.Count > 0 Then
                             Dim search As New Hashtable
                             search.Add("AnthroID", anthro.ID)
-                            If part.WeightHeights.Count > 0 Then
+                            If part.BMIAges.Count > 0 Then
                                 Dim bmiage As Custom.BMIAge = part.BMIAges.FindFirstInTheList(search)
                                 If bmiage IsNot Nothing Then
 

@@ -126,9 +126,9 @@ Public Class DualParticipantSearchPresenter
             Dim incomefamily As ClinicServicesDataModule.Interface.BusinessEntities.cIncomeFamily = _datamodule.BenefitFamily.cIncomeFamilyList.FindFirstInTheList(searchHash)
             If incomefamily Is Nothing Then
                 Dim inc_family As New ClinicServicesDataModule.Interface.BusinessEntities.cIncomeFamily(_datamodule.BenefitFamily.ID)
-                ' The new income family keeps the full endorser name as its description and
-                ' the endorser's FFMemberID as its economic unit number.
-                inc_family.Description = _datamodule.BenefitFamily.Endorser.FullNameFirstNameFirst
+                ' The new income family takes the name it was looked up by as its description
+                ' and the endorser's FFMemberID as its economic unit number.
+                inc_family.Description = CStr(searchHash("Description"))
                 inc_family.EconomicUnitNr = _datamodule.BenefitFamily.Endorser.FFMemberID
                 inc_family.EffectiveDt = DateTimeOffset.Now
                 inc_family.EffectiveDtAsSaved = inc_family.EffectiveDt

@@ -242,7 +242,7 @@ Public Class Enrollment
 
 
             If _presenter.FamilyMember.cParticipantList(0).AgeInMonths < 24 Then
-                extPopUpBase.SetRequired(lblMother, Not _presenter.FamilyMember.cParticipantList(0).IsVOCApplicationType)
+                extPopUpBase.SetRequired(lblMother, Not (_presenter.FamilyMember.cParticipantList(0).IsPreCertifiedApplicationType OrElse _presenter.FamilyMember.cParticipantList(0).IsVOCApplicationType))
             Else
                 extPopUpBase.SetRequired(lblMother, False)
             End If

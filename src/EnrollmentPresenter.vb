@@ -355,24 +355,26 @@ Public Class EnrollmentPresenter : Inherits Infrastructure.Interface.Presenter(O
 
                         ' Only issuances first used on or after the first of the current month
                         ' are removed. Run on the 17th, the cutoff is the 1st, so issuances
-                        ' from the month before stay. The query is lazy and runs at Count and
-                        ' again at AddRange.
+                        ' from the month before stay. The query is lazy and runs at Count, again
+                        ' at AddRange and again at ToList, before anything is removed.
                         Dim filteredEBTList As IEnumerable(Of cParticipantEBTIssuance) = From issuance In .cParticipantEBTIssuanceList Where issuance.FirstUseDtDate.Value >= New Date(Date.Now.Year, Date.Now.Month, 1)
                         Dim ebtList As IEnumerable(Of cParticipantEBTIssuance) = (From issuance In filteredEBTList Select issuance)
 
                         If (ebtList.Count > 0) Then
                             .cParticipantEBTIssuanceDeletedList.AddRange(ebtList)
-                            ' Every issuance in the deleted list gets a new removal record on
-                            ' each pass, including issuances removed by earlier calls. In this
-                            ' branch the records go to the endorser's income family.
-                            For Each ebtItem As cParticipantEBTIssuance In .cParticipantEBTIssuanceDeletedList
+                            ' Only the issuances just removed get a removal record. In this branch
+                            ' the records go to the endorser's income family, when there is one.
+                            For Each ebtItem As cParticipantEBTIssuance In ebtList.ToList()
                                 .cParticipantEBTIssuanceList.Remove(ebtItem)
-                                EUIssuanceRemoved(currentIncF, ebtItem)
+                                If Not currentIncF Is Nothing Then
+                                    EUIssuanceRemoved(currentIncF, ebtItem)
+                                End If
                             Next
                         ElseIf (.cParticipantEBTIssuanceDeletedList.Count > 0) Then
                             'Put back. !!! Rather check before adding.
 
                             .cParticipantEBTIssuanceList.AddRange(.cParticipantEBTIssuanceDeletedList)
+                            .cParticipantEBTIssuanceDeletedList.Clear()
                             ' Removal records are matched to live issuances by PEIID. Only
                             ' records still marked isNew are taken back.
                             Dim issuanceRemovedList As IEnumerable(Of cEUIssuanceRemoved) = (From removedIssuance As cEUIssuanceRemoved In fosterIncomeFamily.cEUIssuanceRemovedList, issuance As cParticipantEBTIssuance In .cParticipantEBTIssuanceList Where issuance.ID = removedIssuance.PEIID AndAlso removedIssuance.isNew).Select(Function(c) c.removedIssuance)
@@ -404,18 +406,20 @@ Public Class EnrollmentPresenter : Inherits Infrastructure.Interface.Presenter(O
 
                 With FamilyMember.cParticipantList(0)
 
-                    ' The participant is linked to the endorser's income family, the same way
-                    ' as the foster branch links to the foster family.
-                    If .cParticipantIncFamilyList.Count > 0 Then
-                        .cParticipantIncFamilyList(0).IncF_ID = currentIncF.ID
-                    Else
-                        '  Create one.  ********THIS SOMETIMES CREATES DUPLICATE ROWS FOR A PARTICIPANT
-                        Dim pif As New cParticipantIncFamily()
-                        pif.ID = Guid.NewGuid()
-                        pif.InsertDt = Date.UtcNow
-                        pif.IncF_ID = currentIncF.ID
-                        pif.Part_ID = .ID
-                        .cParticipantIncFamilyList.Add(pif)
+                    ' The participant is linked to the endorser's income family, when there is
+                    ' one, the same way as the foster branch links to the foster family.
+                    If Not currentIncF Is Nothing Then
+                        If .cParticipantIncFamilyList.Count > 0 Then
+                            .cParticipantIncFamilyList(0).IncF_ID = currentIncF.ID
+                        Else
+                            '  Create one.  ********THIS SOMETIMES CREATES DUPLICATE ROWS FOR A PARTICIPANT
+                            Dim pif As New cParticipantIncFamily()
+                            pif.ID = Guid.NewGuid()
+                            pif.InsertDt = Date.UtcNow
+                            pif.IncF_ID = currentIncF.ID
+                            pif.Part_ID = .ID
+                            .cParticipantIncFamilyList.Add(pif)
+                        End If
                     End If
                     If (.cReturnedFormulaList.Count > 0) Then
 
@@ -434,20 +438,26 @@ Public Class EnrollmentPresenter : Inherits Infrastructure.Interface.Presenter(O
 
                         If (ebtList.Count > 0) Then
                             .cParticipantEBTIssuanceDeletedList.AddRange(ebtList)
-                            For Each ebtItem As cParticipantEBTIssuance In .cParticipantEBTIssuanceDeletedList
+                            For Each ebtItem As cParticipantEBTIssuance In ebtList.ToList()
                                 .cParticipantEBTIssuanceList.Remove(ebtItem)
                                 ' In this branch the removal records go to the foster income
-                                ' family that was just ended, not to the endorser's.
-                                EUIssuanceRemoved(endIncomeFamily, ebtItem)
+                                ' family that was just ended, if one was found, not to the
+                                ' endorser's.
+                                If Not endIncomeFamily Is Nothing Then
+                                    EUIssuanceRemoved(endIncomeFamily, ebtItem)
+                                End If
                             Next
                         ElseIf (.cParticipantEBTIssuanceDeletedList.Count > 0) Then
                             'Put back. !!! Rather check before adding.
 
                             .cParticipantEBTIssuanceList.AddRange(.cParticipantEBTIssuanceDeletedList)
-                            Dim issuanceRemovedList As IEnumerable(Of cEUIssuanceRemoved) = (From removedIssuance As cEUIssuanceRemoved In currentIncF.cEUIssuanceRemovedList, issuance As cParticipantEBTIssuance In .cParticipantEBTIssuanceList Where issuance.ID = removedIssuance.PEIID AndAlso removedIssuance.isNew).Select(Function(c) c.removedIssuance)
+                            .cParticipantEBTIssuanceDeletedList.Clear()
+                            If Not currentIncF Is Nothing Then
+                                Dim issuanceRemovedList As IEnumerable(Of cEUIssuanceRemoved) = (From removedIssuance As cEUIssuanceRemoved In currentIncF.cEUIssuanceRemovedList, issuance As cParticipantEBTIssuance In .cParticipantEBTIssuanceList Where issuance.ID = removedIssuance.PEIID AndAlso removedIssuance.isNew).Select(Function(c) c.removedIssuance)
 
-                            If issuanceRemovedList.Count > 0 Then
-                                currentIncF.cEUIssuanceRemovedList.RemoveAll(Function(c) issuanceRemovedList.Contains(c))
+                                If issuanceRemovedList.Count > 0 Then
+                                    currentIncF.cEUIssuanceRemovedList.RemoveAll(Function(c) issuanceRemovedList.Contains(c))
+                                End If
                             End If
 
                         End If

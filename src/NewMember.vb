@@ -846,7 +846,7 @@ Public Class NewMember
                 'Call Validate method to check all other contexts
                 If Not member Is Nothing Then
                     If Me.Presenter.ValidateUpdatedDOB(member) Then
-                        'If the validation is successful, update the DOB
+                        'If the validation found problems, put the previous DOB back
                         If Not member Is Nothing AndAlso Not Me._prevDateBirth.Equals(Date.MinValue) AndAlso Me._prevDateBirth <> Nothing Then
                             member.BirthDtDate = Me._prevDateBirth.Date
                             member.BirthDt = CType(prevDob, DateTimeOffset)

@@ -77,7 +77,7 @@ Public Class NewMemberPresenter
     Private _CED As DateTime
     Private newCED As DateTimeOffset?
     Private _newWeekGestation As Decimal
-    Private _breastfeedingRecs As List(Of cBreastfeeding)
+    Private _breastfeedingRecs As New List(Of cBreastfeeding)
 
     <EventPublication("Choose Person ID", PublicationScope.Global)> _
     Public Event LoadChoosePersonPopUp As EventHandler(Of EventArgs)
@@ -1168,7 +1168,7 @@ Public Class NewMemberPresenter
 
             thislocalAgency = _localAgencyService.GetLocalAgency(currentClinic.LA_ID)
         End If
-        Dim la_id As Guid = thislocalAgency.ID
+        Dim la_id As Guid = If(thislocalAgency Is Nothing, Guid.Empty, thislocalAgency.ID)
         Dim clnID As Guid = clinicID
         Const dobPermission As String = "IN Member/Proxy Update DOB"
         Dim dobAuth As IUnitAccess
@@ -1230,8 +1230,8 @@ Public Class NewMemberPresenter
             error_message += _validationErrors
         End If
         If Not FamilyMember Is Nothing AndAlso FamilyMember.IsInEditMode Then
-            Dim MinExpectedDOBDate As Date = member.BirthDtDate.Value.AddDays(-56)
-            Dim MaxExpectedDOBDate As Date = member.BirthDtDate.Value.AddDays(140)
+            Dim MinExpectedDOBDate As Date = If(member.BirthDtDate.HasValue, member.BirthDtDate.Value.AddDays(-56), Date.MinValue)
+            Dim MaxExpectedDOBDate As Date = If(member.BirthDtDate.HasValue, member.BirthDtDate.Value.AddDays(140), Date.MinValue)
             Dim memberAgeInMons As Long = member.AgeInYearsExcludingThisMonth
             If member.cParticipantList.Count > 0 Then
                 part = member.cParticipantList(0)

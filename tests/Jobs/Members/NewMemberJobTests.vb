@@ -11,9 +11,13 @@ Namespace Jobs.Members
             Dialogs.TypeText(view, "dtmBirthDate", New Date(1990, 5, 1).ToShortDateString())
         End Sub
 
+        ''' <summary>
+        ''' The family has no clinic yet, so no local agency either.
+        ''' </summary>
         <Fact>
         Public Sub AddsAProxyWithItsApprovalRecord()
             Dim run As New ProgramRun()
+            run.Data.BenefitFamily.Cln_ID = Guid.Empty
             Dim emptyAge As String = Nothing
             Dialogs.Expect(Of NewMember)( _
                 Sub(view)

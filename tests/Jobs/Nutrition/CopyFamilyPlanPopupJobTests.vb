@@ -6,12 +6,15 @@ Namespace Jobs.Nutrition
 
         ''' <summary>
         ''' Every current participant starts ticked, the first row too; the user unticks Daniel.
-        ''' Each participant left ticked gets one education of the "Family Care Plan" topic: its
-        ''' points 111, 112, 113 and pamphlets 011, 012, and no more than that.
+        ''' Each participant left ticked gets one education of the "Family Care Plan" topic: the
+        ''' points of both its subtopics, 111, 112, 113 and 121, and pamphlets 011, 012, and no more
+        ''' than that. Lucia, now not breastfeeding, is not taught the topic: hers comes last and
+        ''' stays empty.
         ''' </summary>
         <Fact>
         Public Sub GivesEachTickedParticipantTheFamilyCarePlanEducation()
             Dim run As New ProgramRun(0)
+            Participant(run, "Lucia").CurrentParticipantType.ParticipantTypeCD = "N"
             Dim rows As String = Nothing
             Dialogs.Expect(Of CopyCompletedFamilyNtrnEdu)( _
                 Sub(view)
@@ -21,11 +24,12 @@ Namespace Jobs.Nutrition
                     Press(view, "btnOK")
                 End Sub)
             run.Publish("CopyFamilyPlanPopup")
-            Assert.Equal("Elena Maria Reyes Pregnant, Daniel Reyes Infant, Camila Reyes Child, Lucia Ines Reyes Breastfeeding", rows)
+            Assert.Equal("Elena Maria Reyes Pregnant, Daniel Reyes Infant, Camila Reyes Child, Lucia Ines Reyes Not Breastfeeding", rows)
             Assert.Equal("", Added(Participant(run, "Daniel")))
-            For Each name As String In {"Elena", "Camila", "Lucia"}
-                Assert.Equal("111,112,113/011,012", Added(Participant(run, name)))
+            For Each name As String In {"Elena", "Camila"}
+                Assert.Equal("111,112,113,121/011,012", Added(Participant(run, name)))
             Next
+            Assert.Equal("/", Added(Participant(run, "Lucia")))
         End Sub
 
     End Class

@@ -8,9 +8,10 @@ Namespace Jobs.Nutrition
 
         ''' <summary>
         ''' Elena's newest care plan copied, at participant level, to the others, all ticked at
-        ''' the start: each gets a new plan with her goals and the subjective, objective and
-        ''' assessment texts of its own records (previous goals and interview; measurements,
-        ''' blood work, percentiles, postpartum time; assessed risks).
+        ''' the start: each gets a new plan, last changed by the signed-on staff member, with her
+        ''' goals and the subjective, objective and assessment texts of its own records (previous
+        ''' goals and interview; measurements, blood work, percentiles, postpartum time; assessed
+        ''' risks).
         ''' </summary>
         <Fact>
         Public Sub GivesEachTickedParticipantAPlanWithTheGoalsAndItsOwnSummaries()
@@ -27,10 +28,12 @@ Namespace Jobs.Nutrition
             Assert.Equal("Camila Reyes No, Daniel Reyes Yes, Lucia Ines Reyes No", rows)
             Dim source As cParticipantCarePlan = Participant(run, "Elena").cParticipantCarePlanList.Last()
             Assert.False(Participant(run, "Elena").cParticipantCarePlanList.Any(Function(p) p.IsNew))
+            Dim user As Guid = run.Root.Services.Get(Of TALMEBEX.LoginController.Interface.Services.ILoginService)(True).GetStfpID
             Dim made As New List(Of String)
             For Each name As String In {"Camila", "Daniel", "Lucia"}
                 Dim plan As cParticipantCarePlan = Participant(run, name).cParticipantCarePlanList.Single(Function(p) p.IsNew)
                 Assert.Equal({source.Goal1, source.Goal2, source.Goal3}, {plan.Goal1, plan.Goal2, plan.Goal3})
+                Assert.Equal(user, plan.ModifyStfpID)
                 made.Add(Stable(plan.SSystemSupplied) & "|" & Stable(plan.OSystemSupplied) & "|" & Stable(plan.ASystemSupplied))
             Next
             Assert.Equal("D Previous Goals: Offer snacks at set times only|Serve vegetables with every dinner|" & _

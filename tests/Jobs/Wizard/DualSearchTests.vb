@@ -39,6 +39,24 @@ Namespace Jobs.Wizard
         End Sub
 
         ''' <summary>
+        ''' A participant built for a member joins the endorser's income family, looked up by the
+        ''' first 40 characters of the endorser's name: a longer name adds that family once.
+        ''' </summary>
+        <Fact>
+        Public Sub AddsTheIncomeFamilyOfALongEndorserNameOnce()
+            Dim run As New ProgramRun(4)
+            run.Data.BenefitFamily.Endorser.LastName = "Reyes Montenegro de la Fuente Alvarado"
+            For pass As Integer = 1 To 2
+                run.Data.CurrentFamilyMember.cParticipantList.Clear()
+                WizardSteps.ExpectSearchAndNext("M")
+                run.Publish("Dual Particpant Search")
+            Next
+
+            Assert.Equal({"Elena Maria Reyes", "Elena Maria Reyes Montenegro de la Fuent"}, _
+                         run.Data.BenefitFamily.cIncomeFamilyList.Select(Function(family) family.Description))
+        End Sub
+
+        ''' <summary>
         ''' A new member has no sex yet (9001, no search); a search that reaches the most results
         ''' shows 9029 and keeps Next off; one that finds nothing shows 9032 and lets Next on.
         ''' </summary>

@@ -13,6 +13,10 @@ Namespace Jobs.Wizard
             Return Dialogs.Status(view).Split(" "c)(0)
         End Function
 
+        Private Shared Function Issuance(ByVal firstUsed As Date) As cParticipantEBTIssuance
+            Return New cParticipantEBTIssuance With {.ID = Guid.NewGuid(), .FirstUseDtDate = firstUsed}
+        End Function
+
         <Fact>
         Public Sub EnrollsWithTheAnswersGiven()
             Dim run As New ProgramRun(1)
@@ -92,12 +96,16 @@ Namespace Jobs.Wizard
         ''' <summary>
         ''' A foster child needs a foster care date and is moved to an income family of its own;
         ''' no longer a foster child, that family ends and the child is back in the endorser's;
-        ''' made a foster child again, the same family is open again.
+        ''' made a foster child again, the same family is open again. The issuance first used this
+        ''' month leaves each time she is made a foster child and comes back when she is not; one
+        ''' issued later leaves when she is then no longer a foster child, the only removal her
+        ''' foster family records.
         ''' </summary>
         <Fact>
         Public Sub FosterCareOnOffAndOnAgain()
             Dim run As New ProgramRun(2)
             Dim camila As cParticipant = run.Data.CurrentParticipant
+            camila.cParticipantEBTIssuanceList.AddRange({Issuance(Date.Today), Issuance(Date.Today.AddMonths(-1))})
             Dim endorserFamily As cIncomeFamily = run.Data.BenefitFamily.CurrentEndorserIncomeFamily
             Dim fosterFamily As cIncomeFamily = Nothing
             Dim entered As String = Date.Today.AddDays(-10).ToString("MM/dd/yyyy")
@@ -113,6 +121,7 @@ Namespace Jobs.Wizard
                     Dialogs.Click(view, "btnNotFoster")
                     Assert.True(fosterFamily.EndDt.HasValue)
                     Assert.Equal(endorserFamily.ID, camila.cParticipantIncFamilyList(0).IncF_ID)
+                    Assert.Empty(camila.cParticipantEBTIssuanceDeletedList)
                     Dialogs.Click(view, "btnMakeFoster")
                     Dialogs.TypeText(view, "dtmEnteredFoster", entered)
                     Dialogs.Click(view, "btnFinish")
@@ -125,6 +134,52 @@ Namespace Jobs.Wizard
             Assert.Same(fosterFamily, run.Data.BenefitFamily.cIncomeFamilyList.Single(Function(family) family.Description = "Camila Reyes"))
             Assert.False(fosterFamily.EndDt.HasValue OrElse fosterFamily.EndDtDate.HasValue OrElse fosterFamily.EndDtAsSaved.HasValue)
             Assert.Equal(fosterFamily.ID, camila.cParticipantIncFamilyList(0).IncF_ID)
+
+            Dim later As cParticipantEBTIssuance = Issuance(Date.Today)
+            camila.cParticipantEBTIssuanceList.Add(later)
+            Dialogs.Expect(Of Enrollment)( _
+                Sub(view)
+                    Dialogs.Click(view, "btnNotFoster")
+                    Dialogs.Click(view, "btnFinish")
+                End Sub)
+
+            run.Publish("Enrollment")
+
+            Assert.Equal({later.ID}, fosterFamily.cEUIssuanceRemovedList.Select(Function(removed) removed.PEIID).ToArray())
+        End Sub
+
+        ''' <summary>
+        ''' With no endorser income family, and a foster income family under another name (keyed by
+        ''' the member), foster care goes on and off, or off and on; the issuance first used this
+        ''' month leaves and comes back.
+        ''' </summary>
+        <Theory>
+        <InlineData(False)>
+        <InlineData(True)>
+        Public Sub FosterCareWithoutEndorserFamilyAndAFosterFamilyOfAnotherName(ByVal startsAsFoster As Boolean)
+            Dim run As New ProgramRun(2)
+            Dim family As cBenefitFamily = run.Data.BenefitFamily
+            Dim camila As cParticipant = run.Data.CurrentParticipant
+            Dim recent As cParticipantEBTIssuance = Issuance(Date.Today)
+            family.cIncomeFamilyList.Remove(family.CurrentEndorserIncomeFamily)
+            family.cIncomeFamilyList.Add(New cIncomeFamily(family.ID) With {.Description = "Camila Lopez", .EconomicUnitNr = camila.FamilyMember.FFMemberID})
+            camila.FosterChildIn = startsAsFoster
+            camila.cParticipantEBTIssuanceList.AddRange({recent, Issuance(Date.Today.AddMonths(-1))})
+            Dialogs.Expect(Of Enrollment)( _
+                Sub(view)
+                    Dialogs.Click(view, If(startsAsFoster, "btnNotFoster", "btnMakeFoster"))
+                    Assert.DoesNotContain(recent, camila.cParticipantEBTIssuanceList)
+                    Dialogs.Click(view, If(startsAsFoster, "btnMakeFoster", "btnNotFoster"))
+                    If startsAsFoster Then
+                        Dialogs.TypeText(view, "dtmEnteredFoster", Date.Today.ToString("MM/dd/yyyy"))
+                    End If
+                    Dialogs.Click(view, "btnFinish")
+                End Sub)
+
+            run.Publish("Enrollment")
+
+            Assert.Contains(recent, camila.cParticipantEBTIssuanceList)
+            Assert.Empty(camila.cParticipantEBTIssuanceDeletedList)
         End Sub
 
     End Class
