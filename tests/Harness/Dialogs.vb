@@ -169,7 +169,10 @@ Public NotInheritable Class Dialogs
         Return Find(Of StatusStrip)(view, "barBaseStatus").Items(0).Text
     End Function
 
-    Private Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal args As EventArgs)
+    ''' <summary>
+    ''' Calls the control's own On... method, as the control does when the user acts on it.
+    ''' </summary>
+    Friend Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal args As EventArgs)
         target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Type() {args.GetType()}, Nothing).Invoke(target, New Object() {args})
     End Sub
 

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities
 
 Namespace Jobs.Nutrition
@@ -14,7 +13,7 @@ Namespace Jobs.Nutrition
         Public Sub ClickCheckBox(ByVal grid As DataGridView, ByVal row As Integer)
             grid.Focus()
             grid.CurrentCell = grid.Rows(row).Cells(0)
-            GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, New Object() {New DataGridViewCellEventArgs(0, row)})
+            Dialogs.Raise(grid, "OnCellContentClick", New DataGridViewCellEventArgs(0, row))
         End Sub
 
         ''' <summary>

@@ -22,9 +22,9 @@ Namespace Jobs.Wizard
             Dim combo As ComboBox = Dialogs.Find(Of ComboBox)(parent, name)
             combo.Focus()
             combo.SelectedValue = value
-            Raise(combo, "OnSelectionChangeCommitted", EventArgs.Empty)
-            Raise(combo, "OnValidating", New System.ComponentModel.CancelEventArgs())
-            Raise(combo, "OnValidated", EventArgs.Empty)
+            Dialogs.Raise(combo, "OnSelectionChangeCommitted", EventArgs.Empty)
+            Dialogs.Raise(combo, "OnValidating", New System.ComponentModel.CancelEventArgs())
+            Dialogs.Raise(combo, "OnValidated", EventArgs.Empty)
         End Sub
 
         Public Shared Sub Tick(ByVal parent As Control, ByVal name As String)
@@ -89,10 +89,6 @@ Namespace Jobs.Wizard
             Dim value As cSystemParameter = CType(Activator.CreateInstance(GetType(cSystemParameter), BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, _
                 New Object() {characterValue, integerValue, Nothing, Nothing}, Nothing), cSystemParameter)
             run.Root.Services.Add(Of ISystemParameterService)(New ChangedParameter(shipped, name, value))
-        End Sub
-
-        Private Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal args As EventArgs)
-            target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Type() {args.GetType()}, Nothing).Invoke(target, New Object() {args})
         End Sub
 
         Private Class ChangedParameter
