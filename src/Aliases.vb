@@ -108,10 +108,9 @@ Public Class Aliases
     Private Sub btnRemoveRow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveRow.Click
         If _presenter.GetDeleteConfirmation("Alias") Then
             ' Add to the deleted list before removing from the active list: both lines read
-            ' bsAliases.Current, and after the removal Current points at a different row. Both
-            ' casts assume the lists are List(Of cFMAlias).
-            CType(_presenter.FamilyMember.cFMAliasDeletedList, List(Of cFMAlias)).Add(CType(bsAliases.Current, cFMAlias))
-            CType(_presenter.FamilyMember.cFMAliasList, List(Of cFMAlias)).Remove(CType(bsAliases.Current, cFMAlias))
+            ' bsAliases.Current, and after the removal Current points at a different row.
+            _presenter.FamilyMember.cFMAliasDeletedList.Add(CType(bsAliases.Current, cFMAlias))
+            _presenter.FamilyMember.cFMAliasList.Remove(CType(bsAliases.Current, cFMAlias))
             SetStatusBarError("")
         End If
 

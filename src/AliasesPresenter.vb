@@ -93,7 +93,7 @@ Public Class AliasesPresenter
 #End Region
     Public Function CreateAlias() As cFMAlias
         ' FamilyMember must already be set, because its ID links the new alias to that member.
-        Dim newAlias As New cFMAlias(CType(True, Boolean?), FamilyMember.ID)
+        Dim newAlias As New cFMAlias(True, FamilyMember.ID)
         newAlias.ModifiedUserName = _currentStaffName
         Return newAlias
     End Function

@@ -31,7 +31,7 @@ Partial Public Class Application
     Public WriteOnly Property Presenter() As ApplicationPresenter
         Set(ByVal value As ApplicationPresenter)
             _presenter = value
-            _presenter.View = CType(Me, IApplication)
+            _presenter.View = Me
         End Set
     End Property
 
@@ -77,8 +77,8 @@ Partial Public Class Application
     Public Sub BindData()
 
         ' Only the first participant is used, so an empty cParticipantList throws here.
-        Me.bsParticipant.DataSource = CType(_presenter.FamilyMember.cParticipantList, Global.System.Collections.Generic.List(Of Global.TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cParticipant))(0)
-        Me.bsApplication.DataSource = CType(_presenter.FamilyMember.cParticipantList, Global.System.Collections.Generic.List(Of Global.TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cParticipant))(0).cApplicationList
+        Me.bsParticipant.DataSource = _presenter.FamilyMember.cParticipantList(0)
+        Me.bsApplication.DataSource = _presenter.FamilyMember.cParticipantList(0).cApplicationList
         ' The last application becomes current, and edits apply to it. If cApplicationList is
         ' empty, Current stays Nothing and the next line throws.
         Me.bsApplication.MoveLast()

@@ -45,7 +45,7 @@ Public Class FamilyMemberHistory
 
         ' Only the first participant is shown; an empty list means there is no enrollment history
         ' to bind.
-        Dim ParticipantList As List(Of TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cParticipant) = CType(_presenter.FamilyMember.cParticipantList, List(Of TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cParticipant))
+        Dim ParticipantList As List(Of TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cParticipant) = _presenter.FamilyMember.cParticipantList
 
         If ParticipantList.Count > 0 Then
             bsParticipant.DataSource = ParticipantList(0)

@@ -270,9 +270,9 @@ Public Class HIEDataDisplayPresenter
             Dim found As cAnthro = _anthros.Find(Function(p) p.ID.Equals(re.Id))
 
             If found Is Nothing Then
-                If CType(args, HIEEventArgs).Action = EnumHIEValidationAction.Add Then
+                If args.Action = EnumHIEValidationAction.Add Then
                     _anthros.Add(New cAnthro With
-                                    {.ID = CType(re, HIEEventArgs).Id,
+                                    {.ID = re.Id,
                                      .BirthMeasureIn = re.BirthIn,
                                      .CollectedDt = re.CollectedDate,
                                      .HeightInches = re.Height,
@@ -280,7 +280,7 @@ Public Class HIEDataDisplayPresenter
                                      .CircumferenceInches = re.HeadCircumference})
                 End If
             Else
-                If CType(args, HIEEventArgs).Action <> EnumHIEValidationAction.Add Then
+                If args.Action <> EnumHIEValidationAction.Add Then
                     _anthros.Remove(found)
                 End If
             End If
@@ -289,12 +289,12 @@ Public Class HIEDataDisplayPresenter
             Dim found As cBloodWork = _bws.Find(Function(p) p.ID.Equals(re.Id))
 
             If found Is Nothing Then
-                If CType(args, HIEEventArgs).Action = EnumHIEValidationAction.Add Then
+                If args.Action = EnumHIEValidationAction.Add Then
                     ' The altitude code comes from the family's clinic, not from the exchange. The
                     ' first blood record triggers the clinic lookup.
                     _bws.Add(New cBloodWork With
                                 {
-                                    .ID = CType(re, HIEEventArgs).Id,
+                                    .ID = re.Id,
                                     .BloodWorkTakenIn = True,
                                     .AltitudeCd = ClinicAltitudeCd,
                                     .PacksPerDayCd = String.Empty,
@@ -304,7 +304,7 @@ Public Class HIEDataDisplayPresenter
                                     .LeadLevel = re.LeadLevel})
                 End If
             Else
-                If CType(args, HIEEventArgs).Action <> EnumHIEValidationAction.Add Then
+                If args.Action <> EnumHIEValidationAction.Add Then
                     _bws.Remove(found)
                 End If
             End If
@@ -375,14 +375,14 @@ Public Class HIEDataDisplayPresenter
                 Dim foundpreg As cPregnancy = _pregnancies.Find(Function(p) p.ID.Equals(firstPreg.Id))
 
                 If foundpreg Is Nothing Then
-                    If CType(firstPreg, HIEEventArgs).Action = EnumHIEValidationAction.Add Then
+                    If firstPreg.Action = EnumHIEValidationAction.Add Then
                         _pregnancies.Add(New cPregnancy With
-                                             {.ID = CType(firstPreg, HIEEventArgs).Id,
+                                             {.ID = firstPreg.Id,
                                               .ExpectedDeliveryDt = firstPreg.ExpectedDeliveryDate,
                                               .EffectiveDt = firstPreg.CollectedDate})
                     End If
                 Else
-                    If CType(firstPreg, HIEEventArgs).Action <> EnumHIEValidationAction.Add Then
+                    If firstPreg.Action <> EnumHIEValidationAction.Add Then
                         _pregnancies.Remove(foundpreg)
                     End If
                 End If
@@ -396,7 +396,7 @@ Public Class HIEDataDisplayPresenter
                 End If
 
                 If foundInterview Is Nothing Then
-                    If CType(eargs, HIEEventArgs).Action = EnumHIEValidationAction.Add Then
+                    If eargs.Action = EnumHIEValidationAction.Add Then
                         If _HIEType.Equals(CType(EnumHIETypes.HealthInformationExchange_INTPARENT, Byte)) Then
                             _interviews.Add(New cInterviewInfant With
                                                 {.ID = eargs.Id,
@@ -408,7 +408,7 @@ Public Class HIEDataDisplayPresenter
                         End If
                     End If
                 Else
-                    If CType(eargs, HIEEventArgs).Action <> EnumHIEValidationAction.Add Then
+                    If eargs.Action <> EnumHIEValidationAction.Add Then
                         _interviews.Remove(foundInterview)
                     End If
                 End If
@@ -421,10 +421,10 @@ Public Class HIEDataDisplayPresenter
                 Dim found As cMedicalDocumentation = _medDocs.Find(Function(p) p.ID.Equals(medDocArgs.Id))
 
                 If found Is Nothing Then
-                    If CType(medDocArgs, HIEEventArgs).Action = EnumHIEValidationAction.Add Then
+                    If medDocArgs.Action = EnumHIEValidationAction.Add Then
                         _medDocs.Add(New cMedicalDocumentation With
                                     {
-                                        .ID = CType(medDocArgs, HIEEventArgs).Id,
+                                        .ID = medDocArgs.Id,
                                         .SpclForRenewDt = medDocArgs.RxExpirationDate,
                                         .ApprovedByNm = medDocArgs.ApprovedBy,
                                         .PrescribingAuthNm = medDocArgs.Authority,
@@ -433,7 +433,7 @@ Public Class HIEDataDisplayPresenter
                                     })
                     End If
                 Else
-                    If CType(medDocArgs, HIEEventArgs).Action <> EnumHIEValidationAction.Add Then
+                    If medDocArgs.Action <> EnumHIEValidationAction.Add Then
                         _medDocs.Remove(found)
                     End If
                 End If

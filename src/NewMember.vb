@@ -828,7 +828,7 @@ Public Class NewMember
                             ' ReadValue pulls the restored member value back into the picker so it
                             ' shows the old date.
                             Me.dtmBirthDate.DataBindings(0).ReadValue()
-                            member.OriginalValues("BirthDt") = CType(prevDob, DateTimeOffset)
+                            member.OriginalValues("BirthDt") = prevDob
 
                         End If
                         Me.setAgeLabel()
@@ -849,9 +849,9 @@ Public Class NewMember
                         'If the validation found problems, put the previous DOB back
                         If Not member Is Nothing AndAlso Not Me._prevDateBirth.Equals(Date.MinValue) AndAlso Me._prevDateBirth <> Nothing Then
                             member.BirthDtDate = Me._prevDateBirth.Date
-                            member.BirthDt = CType(prevDob, DateTimeOffset)
+                            member.BirthDt = prevDob
                             Me.dtmBirthDate.DataBindings(0).ReadValue()
-                            member.OriginalValues("BirthDt") = CType(prevDob, DateTimeOffset)
+                            member.OriginalValues("BirthDt") = prevDob
 
 
                         End If
@@ -876,9 +876,9 @@ Public Class NewMember
                             ElseIf reloadMessage.Equals("False") Then
 
                                 member.BirthDtDate = Me._prevDateBirth.Date
-                                member.BirthDt = CType(prevDob, DateTimeOffset)
+                                member.BirthDt = prevDob
                                 Me.dtmBirthDate.DataBindings(0).ReadValue()
-                                member.OriginalValues("BirthDt") = CType(prevDob, DateTimeOffset)
+                                member.OriginalValues("BirthDt") = prevDob
                                 Me.setAgeLabel()
 
                             End If
