@@ -41,9 +41,9 @@ Public Class CopyNutritionEducationGoals
         headerStyle.WrapMode = DataGridViewTriState.[False]
         Me.grdParticipants.ColumnHeadersDefaultCellStyle = headerStyle
 
-        ' Column 3 is IsHighRisk, the fourth column added in the designer; a val of 1 hides it and
-        ' any other value shows it, so reordering columns breaks this.
-        If val = 1 Then
+        ' Column 3 is IsHighRisk, the fourth column added in the designer; the family level hides
+        ' it and any other value shows it, so reordering columns breaks this.
+        If val = Infrastructure.Interface.StateName.Family Then
             Me.grdParticipants.Columns.Item(3).Visible = False
         Else
             Me.grdParticipants.Columns.Item(3).Visible = True

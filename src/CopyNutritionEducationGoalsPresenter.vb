@@ -42,10 +42,10 @@ Public Class CopyNutritionEducationGoalsPresenter
         ' key the caller stored the plan under. A level type that is neither Individual nor Family
         ' leaves both source plans Nothing, and CopyGoals then adds nothing.
         If WorkItem.State(StateName.LevelType) = StateName.Individual Then
-            View.val = 0
+            View.val = StateName.Individual
             _copypart = DirectCast(WorkItem.State.Item("craeteobj"), cParticipantCarePlan)
         ElseIf WorkItem.State(StateName.LevelType) = StateName.Family Then
-            View.val = 1
+            View.val = StateName.Family
             _copyfamily = DirectCast(WorkItem.State.Item("craeteobj"), cFamilyCarePlan)
         End If
     End Sub

@@ -107,12 +107,12 @@ Public Class EnrollmentPresenter : Inherits Infrastructure.Interface.Presenter(O
     End Property
     Public ReadOnly Property SexCodes() As cCodeType
         Get
-            Return _codeService.GetCodeList(133, True)
+            Return _codeService.GetCodeList(enumCodeTypeKey.Sex, True)
         End Get
     End Property
     Public ReadOnly Property ActiveSexCodes() As cCodeType
         Get
-            Return _codeService.GetCodeList(133, True, True)
+            Return _codeService.GetCodeList(enumCodeTypeKey.Sex, True, True)
         End Get
     End Property
     Public ReadOnly Property OrientationCodes() As cCodeType

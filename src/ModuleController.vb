@@ -175,10 +175,11 @@ Public Class ModuleController
 
     <EventSubscription("CopyFamilyPlanPopup", Thread:=ThreadOption.UserInterface)> _
     Public Sub onCopyFamilyCompletedNtrnEdu(ByVal sender As Object, ByVal e As TALMEBEX.Infrastructure.Interface.EventArgs(Of TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cFamilyCarePlan))
-        ' "craeteobj" is shared with onCopyNutritionGoals. The value under key "2" tells which
-        ' type was stored there: 1 for a family care plan, 0 for a participant care plan.
+        ' "craeteobj" is shared with onCopyNutritionGoals. The value under StateName.LevelType
+        ' tells which type was stored there: Family for a family care plan, Individual for a
+        ' participant care plan.
         Me.WorkItem.State("craeteobj") = e.Data
-        Me.WorkItem.State(CStr(2)) = 1
+        Me.WorkItem.State(StateName.LevelType) = StateName.Family
         Dim info As New DialogSmartPartInfo
         info.Title = "Nutrition Education"
         info.ControlBox = False
@@ -191,9 +192,9 @@ Public Class ModuleController
     <EventSubscription("CopyNutritionGoals", Thread:=ThreadOption.UserInterface)> _
     Public Sub onCopyNutritionGoals(ByVal sender As Object, ByVal e As EventArgs(Of TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cParticipantCarePlan))
         Me.WorkItem.State("craeteobj") = e.Data
-        ' Key "2" must be set along with "craeteobj". Otherwise a 1 left from an earlier family
-        ' plan copy would still be in state.
-        Me.WorkItem.State(CStr(2)) = 0
+        ' StateName.LevelType must be set along with "craeteobj". Otherwise a Family left from an
+        ' earlier family plan copy would still be in state.
+        Me.WorkItem.State(StateName.LevelType) = StateName.Individual
         Dim info As New DialogSmartPartInfo
         info.Title = "Copy Goals"
         info.ControlBox = False
