@@ -109,14 +109,14 @@ Public Class AliasesPresenter
             oErrorService = WorkItem.Services.Get(Of ErrorMessageController.Interface.Services.IErrorMessageService)()
 
             Dim oList As New ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
-            Dim xXVar As ErrorMessageController.Interface.BusinessEntities.cErrorMessage
+            Dim oErrorMessage As ErrorMessageController.Interface.BusinessEntities.cErrorMessage
             ' Only the first result is reported, because the loop exits after one message. Each
             ' result's Message must hold a numeric error code, or Convert.ToInt32 throws; the
             ' looked-up text is a format template filled from the result's Parameters.
             For Each iResult As WICValidationResult In oValidationResults
-                xXVar = oErrorService.GetErrorMessage(Convert.ToInt32(iResult.Message))
-                xXVar.PublicErrorDc = String.Format(xXVar.PublicErrorDc, iResult.Parameters)
-                Me.View.SetStatusBarError(xXVar.PublicErrorCd.ToString & " " & xXVar.PublicErrorDc)
+                oErrorMessage = oErrorService.GetErrorMessage(Convert.ToInt32(iResult.Message))
+                oErrorMessage.PublicErrorDc = String.Format(oErrorMessage.PublicErrorDc, iResult.Parameters)
+                Me.View.SetStatusBarError(oErrorMessage.PublicErrorCd.ToString & " " & oErrorMessage.PublicErrorDc)
                 Exit For
             Next
             ' The overall result still reflects every rule, even though only one message reached
@@ -136,7 +136,7 @@ Public Class AliasesPresenter
         oErrorService = WorkItem.Services.Get(Of ErrorMessageController.Interface.Services.IErrorMessageService)()
 
         Dim oList As New ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
-        Dim xXVar As ErrorMessageController.Interface.BusinessEntities.cErrorMessage
+        Dim oErrorMessage As ErrorMessageController.Interface.BusinessEntities.cErrorMessage
         'Validate the List.
         Dim isvalid As Boolean = True
         Dim isError As Boolean
@@ -147,9 +147,9 @@ Public Class AliasesPresenter
             ' Only Nothing or an empty string fails here; a name of spaces passes.
             If String.IsNullOrEmpty(item.FirstName) Then
                 'error message required
-                xXVar = oErrorService.GetErrorMessage(9001)
-                xXVar.PublicErrorDc = String.Format(xXVar.PublicErrorDc, "First Name")
-                Me.View.SetStatusBarError(xXVar.PublicErrorCd.ToString & " " & xXVar.PublicErrorDc)
+                oErrorMessage = oErrorService.GetErrorMessage(9001)
+                oErrorMessage.PublicErrorDc = String.Format(oErrorMessage.PublicErrorDc, "First Name")
+                Me.View.SetStatusBarError(oErrorMessage.PublicErrorCd.ToString & " " & oErrorMessage.PublicErrorDc)
                 isvalid = False
                 isError = True
                 Exit For
@@ -157,9 +157,9 @@ Public Class AliasesPresenter
 
             If String.IsNullOrEmpty(item.LastName) AndAlso Not isError Then
                 'error message required
-                xXVar = oErrorService.GetErrorMessage(9001)
-                xXVar.PublicErrorDc = String.Format(xXVar.PublicErrorDc, "Last Name")
-                Me.View.SetStatusBarError(xXVar.PublicErrorCd.ToString & " " & xXVar.PublicErrorDc)
+                oErrorMessage = oErrorService.GetErrorMessage(9001)
+                oErrorMessage.PublicErrorDc = String.Format(oErrorMessage.PublicErrorDc, "Last Name")
+                Me.View.SetStatusBarError(oErrorMessage.PublicErrorCd.ToString & " " & oErrorMessage.PublicErrorDc)
                 isvalid = False
                 Exit For
             End If

@@ -300,8 +300,8 @@ Public Class ApplicationPresenter
         ' ending after the application date is reported. The comparison is strict, so a
         ' sanction ending on the application date passes.
         If Return_Value = False AndAlso _datamodule.CurrentFamilyMember.cParticipantList(0).IsDisqualifiedStatus Then
-            For Each item1 As cParticipantSanction In _datamodule.CurrentFamilyMember.cParticipantList(0).cParticipantSanctionList
-                If item1.EndDt.Date > item.ApplicationDt.Date Then
+            For Each sanction As cParticipantSanction In _datamodule.CurrentFamilyMember.cParticipantList(0).cParticipantSanctionList
+                If sanction.EndDt.Date > item.ApplicationDt.Date Then
                     Dim ErrorMessage As cErrorMessage = errorService.GetErrorMessage(9008)
                     ErrorMessage.PublicErrorDc = String.Format(ErrorMessage.PublicErrorDc, "Sanctions End Date", "Application Date")
                     View.SetStatusBarError(ErrorMessage.PublicErrorCd.ToString() + " " + ErrorMessage.PublicErrorDc)
@@ -328,10 +328,10 @@ Public Class ApplicationPresenter
         'TFS 10501
 
         If item.VOCLastCertEndDt.HasValue AndAlso (FoodIssuanceCycle.EqualsMe("CALENDAR")) Then
-            Dim date1 As Date = item.VOCLastCertEndDt.Value.Date
+            Dim certEndDate As Date = item.VOCLastCertEndDt.Value.Date
             ' Only the last calendar day of the month passes. 30 April passes, while 29 April
             ' shows error 10040.
-            If Not date1.Equals(GetMonthLastDay(item.VOCLastCertEndDt.Value.DateTime).Date) Then
+            If Not certEndDate.Equals(GetMonthLastDay(item.VOCLastCertEndDt.Value.DateTime).Date) Then
                 Dim ErrorMessage As cErrorMessage = errorService.GetErrorMessage(10040)
                 ErrorMessage.PublicErrorDc = String.Format(ErrorMessage.PublicErrorDc)
                 View.SetStatusBarError(ErrorMessage.PublicErrorCd.ToString() + " " + ErrorMessage.PublicErrorDc)

@@ -113,7 +113,7 @@ Public Class ChangeMemberTypePresenter
     End Function
 
     Public Sub OnCloseView(ByVal Endorser As Boolean, ByVal AdditionalEndorser As Boolean, ByVal Proxy As Boolean, _
-                           ByVal InactiveEndorser As Boolean, ByVal InactiveProxy As Boolean, ByVal IsParticipant As Boolean)
+                           ByVal InactiveEndorser As Boolean, ByVal InactiveProxy As Boolean, ByVal RemoveOnly As Boolean)
         Dim TypeCode As String = String.Empty
 
         ' Flags are checked in order and the first True one decides the type. If none is set,

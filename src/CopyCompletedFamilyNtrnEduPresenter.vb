@@ -98,14 +98,14 @@ Public Class CopyCompletedFamilyNtrnEduPresenter
     End Property
 
 
-    Public ReadOnly Property NutritionPamphletsActive(ByVal part As String) As List(Of cNutritionEducationTopicReadOnly)
+    Public ReadOnly Property NutritionPamphletsActive(ByVal partType As String) As List(Of cNutritionEducationTopicReadOnly)
         Get
             Dim ml As New List(Of cNutritionEducationTopicReadOnly)
             Dim ml2 As New List(Of cNutritionEducationTopicReadOnly)
             If _datamodule.CurrentParticipant IsNot Nothing AndAlso _datamodule.CurrentParticipant.CurrentParticipantType IsNot Nothing Then
 
                 ' Unlike topics, pamphlets are also filtered by the benefit family's local agency.
-                ml = _nutritionService.GetNutritionEducationTopicsWithPamphlets(True, part.Trim.ToUpper, _datamodule.BenefitFamily.LocalAgencyId)
+                ml = _nutritionService.GetNutritionEducationTopicsWithPamphlets(True, partType.Trim.ToUpper, _datamodule.BenefitFamily.LocalAgencyId)
                 Return ml
             End If
             Return ml2
@@ -130,13 +130,13 @@ Public Class CopyCompletedFamilyNtrnEduPresenter
 
         Dim cNtrEd As cCompletedNtrEd
 
-        For Each f As cParticipant In selectedList
+        For Each participant As cParticipant In selectedList
             Dim pamphlets As New List(Of cNutritionEducationPamphletReadOnly)
             Dim cpts As New List(Of cNutritionEducationCounselingPointReadOnly)
-            If f.CurrentParticipantType IsNot Nothing Then
+            If participant.CurrentParticipantType IsNot Nothing Then
                 ' Goes through the default property, so this list is empty when the data module's
-                ' current participant has no type, even if f has one.
-                ptList = Me.NutritionEducationTopicsActive(f.CurrentParticipantType.ParticipantTypeCD.Trim().ToUpper)
+                ' current participant has no type, even if this participant has one.
+                ptList = Me.NutritionEducationTopicsActive(participant.CurrentParticipantType.ParticipantTypeCD.Trim().ToUpper)
                 If ptList.Count > 0 Then
                     For Each pt As cNutritionEducationTopicReadOnly In ptList
                         ' Exact, case-sensitive match on the topic name.
@@ -160,7 +160,7 @@ Public Class CopyCompletedFamilyNtrnEduPresenter
                 Dim cnetsks As List(Of cTask) = Me.Data.cFamilyCarePlanList
                 ' A record is added for every typed participant, even when no "Family Care Plan"
                 ' topic was found.
-                cNtrEd = New cCompletedNtrEd(True, f.ID)
+                cNtrEd = New cCompletedNtrEd(True, participant.ID)
                 cNtrEd.RecordedDt = DateTime.Now
                 cNtrEd.HighRiskFollowUpIn = False
                 cNtrEd.LA_ID = Me.Data.LocalAgencyId
@@ -177,7 +177,7 @@ Public Class CopyCompletedFamilyNtrnEduPresenter
                 For Each pmt As cNutritionEducationPamphletReadOnly In pamphlets
                     cNtrEd.cParticipantPamphletList.Add(New cParticipantPamphlet(True, cNtrEd.ID, pmt.ID))
                 Next
-                f.cCompletedNtrEdList.Add(cNtrEd)
+                participant.cCompletedNtrEdList.Add(cNtrEd)
             End If
         Next
 

@@ -61,7 +61,7 @@ Public WriteOnly Property NutritionService() As NutritionController.Interface.Se
     ''' Returns an empty list when there is no current participant or participant type, so the
     ''' loops in CopyCompletedNtrEdus then copy nothing.
     ''' </summary>
-    Default Public ReadOnly Property NutritionEducationTopicsActive(ByVal part As String) As List(Of NutritionController.Interface.BusinessEntities.cNutritionEducationTopicReadOnly)
+    Default Public ReadOnly Property NutritionEducationTopicsActive(ByVal partType As String) As List(Of NutritionController.Interface.BusinessEntities.cNutritionEducationTopicReadOnly)
         Get
             Dim list As New List(Of NutritionController.Interface.BusinessEntities.cNutritionEducationTopicReadOnly)
             If _datamodule.CurrentParticipant IsNot Nothing AndAlso _
@@ -72,7 +72,7 @@ Public WriteOnly Property NutritionService() As NutritionController.Interface.Se
             Return list
         End Get
     End Property
-    Public ReadOnly Property NutritionPamphletsActive(ByVal part As String) As List(Of NutritionController.Interface.BusinessEntities.cNutritionEducationTopicReadOnly)
+    Public ReadOnly Property NutritionPamphletsActive(ByVal partType As String) As List(Of NutritionController.Interface.BusinessEntities.cNutritionEducationTopicReadOnly)
         Get
             Dim list As List(Of NutritionController.Interface.BusinessEntities.cNutritionEducationTopicReadOnly)
             Dim newlist As New List(Of NutritionController.Interface.BusinessEntities.cNutritionEducationTopicReadOnly)
@@ -80,7 +80,7 @@ Public WriteOnly Property NutritionService() As NutritionController.Interface.Se
                      _datamodule.CurrentParticipant.CurrentParticipantType IsNot Nothing Then
                 ' The category code is trimmed and upper-cased, so it must not be Nothing; the
                 ' lookup is limited to the family's local agency.
-                list = _nutritionService.GetNutritionEducationTopicsWithPamphlets(True, part.Trim.ToUpper, _datamodule.BenefitFamily.LocalAgencyId)
+                list = _nutritionService.GetNutritionEducationTopicsWithPamphlets(True, partType.Trim.ToUpper, _datamodule.BenefitFamily.LocalAgencyId)
             Else
                 list = newlist
             End If

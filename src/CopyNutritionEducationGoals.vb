@@ -5,7 +5,7 @@ Public Class CopyNutritionEducationGoals
     Inherits Infrastructure.Layout.BaseClass_Simple_Popup
     Implements ICopyNutritionEducationGoals
 
-    Private _val As Integer
+    Private _levelType As Integer
 
 #Region "Constructors"
 
@@ -43,7 +43,7 @@ Public Class CopyNutritionEducationGoals
 
         ' Column 3 is IsHighRisk, the fourth column added in the designer; the family level hides
         ' it and any other value shows it, so reordering columns breaks this.
-        If val = Infrastructure.Interface.StateName.Family Then
+        If LevelType = Infrastructure.Interface.StateName.Family Then
             Me.grdParticipants.Columns.Item(3).Visible = False
         Else
             Me.grdParticipants.Columns.Item(3).Visible = True
@@ -53,12 +53,12 @@ Public Class CopyNutritionEducationGoals
 
 
 
-    Public Property val() As Integer Implements ICopyNutritionEducationGoals.val
+    Public Property LevelType() As Integer Implements ICopyNutritionEducationGoals.LevelType
         Get
-            Return _val
+            Return _levelType
         End Get
         Set(ByVal value As Integer)
-            _val = value
+            _levelType = value
         End Set
     End Property
 #End Region

@@ -42,10 +42,10 @@ Public Class CopyNutritionEducationGoalsPresenter
         ' key the caller stored the plan under. A level type that is neither Individual nor Family
         ' leaves both source plans Nothing, and CopyGoals then adds nothing.
         If WorkItem.State(StateName.LevelType) = StateName.Individual Then
-            View.val = StateName.Individual
+            View.LevelType = StateName.Individual
             _copypart = DirectCast(WorkItem.State.Item("craeteobj"), cParticipantCarePlan)
         ElseIf WorkItem.State(StateName.LevelType) = StateName.Family Then
-            View.val = StateName.Family
+            View.LevelType = StateName.Family
             _copyfamily = DirectCast(WorkItem.State.Item("craeteobj"), cFamilyCarePlan)
         End If
     End Sub
@@ -358,8 +358,8 @@ Public Class CopyNutritionEducationGoalsPresenter
                 Dim Pregnancy As New cPregnancy
                 Pregnancy = part.LatestPregnancyRecord
 
-                Dim pptime As Integer
                 Dim ppweeks As Integer
+                Dim ppmonths As Integer
                 If Not Pregnancy Is Nothing Then
 
                     If Pregnancy.ActualDeliveryDt IsNot Nothing Then
@@ -367,17 +367,17 @@ Public Class CopyNutritionEducationGoalsPresenter
                         ' After 45 days, 45/7 = 6.43 gives 6 and 45/30 = 1.5 gives 2, so "Weeks
                         ' postpartum: 6" is written. After 100 days, 14.29 gives 14 and 3.33 gives
                         ' 3, so "Months postpartum: 3" is written.
-                        pptime = CInt(DateDiff(DateInterval.Day, Pregnancy.ActualDeliveryDt.Value.Date, Date.Now.Date) / 7)
-                        ppweeks = CInt(DateDiff(DateInterval.Day, Pregnancy.ActualDeliveryDt.Value.Date, Date.Now.Date) / 30)
+                        ppweeks = CInt(DateDiff(DateInterval.Day, Pregnancy.ActualDeliveryDt.Value.Date, Date.Now.Date) / 7)
+                        ppmonths = CInt(DateDiff(DateInterval.Day, Pregnancy.ActualDeliveryDt.Value.Date, Date.Now.Date) / 30)
                     End If
-                    ' ppweeks holds days divided by 30. Weeks are shown while that value rounds
+                    ' ppmonths holds days divided by 30. Weeks are shown while that value rounds
                     ' below 3. At 75 days, 2.5 rounds to 2, so weeks are still shown; at 76 days,
                     ' 2.53 rounds to 3, so months are shown. With no ActualDeliveryDt both values
                     ' stay 0 and "Weeks postpartum: 0" is written.
-                    If ppweeks < 3 Then
-                        val &= "Weeks postpartum: " & pptime.ToString & vbCrLf
+                    If ppmonths < 3 Then
+                        val &= "Weeks postpartum: " & ppweeks.ToString & vbCrLf
                     Else
-                        val &= "Months postpartum: " & ppweeks.ToString & vbCrLf
+                        val &= "Months postpartum: " & ppmonths.ToString & vbCrLf
                     End If
                 End If
 
@@ -793,9 +793,9 @@ Public Class CopyNutritionEducationGoalsPresenter
         ' Only today's sessions count. Each pamphlet is matched against every topic, and a match
         ' ends only that topic's pamphlet scan. A pamphlet listed under two topics therefore
         ' appears twice. The topic list is fetched from the service again for every pamphlet.
-        For Each part1 As cCompletedNtrEd In part.cCompletedNtrEdList
-            If part1.RecordedDt.Date = Date.Now.Date Then
-                For Each pamphletcounseling As cParticipantPamphlet In part1.cParticipantPamphletList
+        For Each completed As cCompletedNtrEd In part.cCompletedNtrEdList
+            If completed.RecordedDt.Date = Date.Now.Date Then
+                For Each pamphletcounseling As cParticipantPamphlet In completed.cParticipantPamphletList
                     For Each nutritiontopic As NutritionController.Interface.BusinessEntities.cNutritionEducationTopicReadOnly In NutritionPamphlets
                         If nutritiontopic.cNutritionEducationPamphletReadOnlyList.Count > 0 Then
                             For Each nutritioncounseling As NutritionController.Interface.BusinessEntities.cNutritionEducationPamphletReadOnly In nutritiontopic.cNutritionEducationPamphletReadOnlyList
@@ -946,12 +946,12 @@ Public Class CopyNutritionEducationGoalsPresenter
     ''' is "C" and the earlier one was "I". No type on that date gives an empty code, which matches
     ''' only an empty current code. CurrentParticipantType must be set.
     ''' </summary>
-    Private Function BloodworkIsStillValid(ByVal FamilyMember As cParticipant, ByVal curBloodwork As cBloodWork) As Boolean
+    Private Function BloodworkIsStillValid(ByVal participant As cParticipant, ByVal curBloodwork As cBloodWork) As Boolean
         BloodworkIsStillValid = False
-        Dim curFamilyMemberCodeType As String = FamilyMember.CurrentParticipantType.ParticipantTypeCD.Trim.ToUpper
+        Dim curFamilyMemberCodeType As String = participant.CurrentParticipantType.ParticipantTypeCD.Trim.ToUpper
         Dim curParticipantCodeType As String = String.Empty
-        If FamilyMember.GetLatestParticipantType(curBloodwork.RecordedDt.DateTime) IsNot Nothing Then
-            curParticipantCodeType = FamilyMember.GetLatestParticipantType(curBloodwork.RecordedDt.DateTime).ParticipantTypeCD.Trim.ToUpper
+        If participant.GetLatestParticipantType(curBloodwork.RecordedDt.DateTime) IsNot Nothing Then
+            curParticipantCodeType = participant.GetLatestParticipantType(curBloodwork.RecordedDt.DateTime).ParticipantTypeCD.Trim.ToUpper
         End If
         Select Case True
             Case curFamilyMemberCodeType = curParticipantCodeType
@@ -965,12 +965,12 @@ Public Class CopyNutritionEducationGoalsPresenter
     ''' <summary>
     ''' This applies the same rule as BloodworkIsStillValid to the measurement's recorded date.
     ''' </summary>
-    Private Function AnthroIsStillValid(ByVal FamilyMember As cParticipant, ByVal curAnthro As cAnthro) As Boolean
+    Private Function AnthroIsStillValid(ByVal participant As cParticipant, ByVal curAnthro As cAnthro) As Boolean
         AnthroIsStillValid = False
-        Dim curFamilyMemberCodeType As String = FamilyMember.CurrentParticipantType.ParticipantTypeCD.Trim.ToUpper
+        Dim curFamilyMemberCodeType As String = participant.CurrentParticipantType.ParticipantTypeCD.Trim.ToUpper
         Dim curParticipantCodeType As String = String.Empty
-        If FamilyMember.GetLatestParticipantType(curAnthro.RecordedDt.DateTime) IsNot Nothing Then
-            curParticipantCodeType = FamilyMember.GetLatestParticipantType(curAnthro.RecordedDt.DateTime).ParticipantTypeCD.Trim.ToUpper
+        If participant.GetLatestParticipantType(curAnthro.RecordedDt.DateTime) IsNot Nothing Then
+            curParticipantCodeType = participant.GetLatestParticipantType(curAnthro.RecordedDt.DateTime).ParticipantTypeCD.Trim.ToUpper
         End If
         Select Case True
             Case curFamilyMemberCodeType = curParticipantCodeType

@@ -167,9 +167,9 @@ Public Class DualParticipantSearchPresenter
     ''' </summary>
     Private Function EndorserFFFamilyId() As Integer
 
-        For Each fmemebr As ClinicServicesDataModule.Interface.BusinessEntities.cFamilyMember In _datamodule.BenefitFamily.cFamilyMemberList
-            If fmemebr.ParentGuardianIn Then
-                Return fmemebr.FFMemberID
+        For Each member As ClinicServicesDataModule.Interface.BusinessEntities.cFamilyMember In _datamodule.BenefitFamily.cFamilyMemberList
+            If member.ParentGuardianIn Then
+                Return member.FFMemberID
             End If
         Next
 

@@ -511,8 +511,8 @@ Public Class EnrollmentPresenter : Inherits Infrastructure.Interface.Presenter(O
 
                 ' A food item entry is added only when none exists for this SFI and product.
                 ' Existing entries keep their quantity.
-                Dim iosfiList As cSFIFoodItem = _datamodule.SFIFoodItems.Where(Function(c) c.ID = issuance.SFI_ID AndAlso c.PCon_ID = issueFood.PCon_ID).FirstOrDefault()
-                If iosfiList Is Nothing Then
+                Dim sfiFoodItem As cSFIFoodItem = _datamodule.SFIFoodItems.Where(Function(c) c.ID = issuance.SFI_ID AndAlso c.PCon_ID = issueFood.PCon_ID).FirstOrDefault()
+                If sfiFoodItem Is Nothing Then
                     'no SFI, so create a dummy, empty SFI
                     Dim fakeSFI As New cSFIFoodItem
                     fakeSFI.ID = issuance.SFI_ID
@@ -771,12 +771,12 @@ Public Class EnrollmentPresenter : Inherits Infrastructure.Interface.Presenter(O
                 If participant.IsInfant AndAlso FamilyMember.IsInEditMode Then
                     Dim filter As New Hashtable
                     filter.Add("ID", participant.ID)
-                    Dim oldParticint As cParticipant = (Data.AllParticipants.FindFirstInTheList(filter))
+                    Dim oldParticipant As cParticipant = (Data.AllParticipants.FindFirstInTheList(filter))
                     For Each part As cParticipant In Data.CurrentParticipants
                         For Each preg As cPregnancy In part.cPregnancyList
                             For Each infBorn As cInfantBorn In preg.cInfantBornList
                                 If infBorn.InfantFullName.Equals(participant.FullNameFirstNameFirst) Then
-                                    If Not preg.Part_ID.Equals(oldParticint.MomPart_ID) Then
+                                    If Not preg.Part_ID.Equals(oldParticipant.MomPart_ID) Then
                                         errorMessage = error_svc.GetErrorMessage(9554)
                                         MyBase.View.SetStatusBarError(errorMessage.PublicErrorCd.ToString & " " & String.Format(errorMessage.PublicErrorDc, "Mother on WIC"))
                                         errorFound = True

@@ -53,7 +53,7 @@ Public Class HIEDataDisplay
 
 #Region " IHIEDataDisplay Implementation "
 
-    Public Sub DisplayAnthroAndBloodwork(ByVal birthAntrho As DataTable, ByVal antroCompareDate As Date, ByVal anthro As DataTable, ByVal bwCompareDate As Date, ByVal bw As DataTable) Implements IHIEDataDisplay.DisplayAnthroAndBloodwork
+    Public Sub DisplayAnthroAndBloodwork(ByVal birthAnthro As DataTable, ByVal anthroCompareDate As Date, ByVal anthro As DataTable, ByVal bwCompareDate As Date, ByVal bw As DataTable) Implements IHIEDataDisplay.DisplayAnthroAndBloodwork
 
         'Initialize a variable to track if at least display one 'Anthro and Blood work' record
         Dim oneRecordDisplayed As Boolean = False
@@ -121,7 +121,7 @@ Public Class HIEDataDisplay
 
             For Each row As DataRow In anthro.Rows
 
-                If row("AnthroDt").ToString().ToDateFromDTOWithoutOffset().Value.Date > antroCompareDate Then
+                If row("AnthroDt").ToString().ToDateFromDTOWithoutOffset().Value.Date > anthroCompareDate Then
 
                     'Create a Anthro control and initialize the control data
                     'by passing the data row from HIE
@@ -161,12 +161,12 @@ Public Class HIEDataDisplay
 
 
         'Loading BirthAnthro record
-        If Not birthAntrho Is Nothing Then
+        If Not birthAnthro Is Nothing Then
             Dim oneBirthAnthroDisplayed As Boolean = False
 
             ' Birth anthro rows are not date-filtered. Every row gets a control, and DisplayData
             ' is called with the extra True argument.
-            For Each row As DataRow In birthAntrho.Rows
+            For Each row As DataRow In birthAnthro.Rows
                 'Create a BirthAnthro control and initialize the control data
                 'by passing the data row from HIE
                 Dim anthroControl As New HIEAnthro
@@ -308,7 +308,7 @@ Public Class HIEDataDisplay
 
                 'Add handler for Interview Accept and Reject
                 AddHandler intrvwControl.DataAccepted, AddressOf OnInterviewAccepted
-                AddHandler intrvwControl.DataRejected, AddressOf OnIterviewRejected
+                AddHandler intrvwControl.DataRejected, AddressOf OnInterviewRejected
 
                 'Check the date before display
                 'HIE Interview only returns one row so check if display once is ok
@@ -408,7 +408,7 @@ Public Class HIEDataDisplay
         _presenter.AddRemoveTempRecord(eventArgs)
     End Sub
 
-    Private Sub OnIterviewRejected(ByVal sender As Object, ByVal eventArgs As TALMEBEX.Infrastructure.Control.HIEInterviewEventArgs)
+    Private Sub OnInterviewRejected(ByVal sender As Object, ByVal eventArgs As TALMEBEX.Infrastructure.Control.HIEInterviewEventArgs)
         _presenter.AddRemoveTempRecord(eventArgs)
     End Sub
 

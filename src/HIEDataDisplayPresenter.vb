@@ -107,8 +107,8 @@ Public Class HIEDataDisplayPresenter
         Dim checkAnthro As Boolean = SysParamAnthroDisplayHeadCirc
         ' Find returns the first match, so at most one birth-measure record and one non-birth
         ' record are used. Any further selections are ignored.
-        Dim keep As cAnthro = _anthros.Find(Function(p) p.BirthMeasureIn)
-        If keep IsNot Nothing Then
+        Dim birthAnthro As cAnthro = _anthros.Find(Function(p) p.BirthMeasureIn)
+        If birthAnthro IsNot Nothing Then
 
             If _HIEType.Equals(CType(EnumHIETypes.HealthInformationExchange_BWANTHRO_PART, Byte)) Then
 
@@ -120,67 +120,67 @@ Public Class HIEDataDisplayPresenter
                         ' clock. A record dated the 3rd at midnight becomes the 3rd at the current
                         ' time, with the local offset. CollectedDt must have a value, or .Value
                         ' throws.
-                        .CollectedDt = New DateTimeOffset(keep.CollectedDt.Value.Date.Add(Date.Now.TimeOfDay()))
-                        .WeightLBS = keep.WeightLBS
-                        .HeightInches = keep.HeightInches
+                        .CollectedDt = New DateTimeOffset(birthAnthro.CollectedDt.Value.Date.Add(Date.Now.TimeOfDay()))
+                        .WeightLBS = birthAnthro.WeightLBS
+                        .HeightInches = birthAnthro.HeightInches
 
                         If checkAnthro Then
-                            .CircumferenceInches = keep.CircumferenceInches
+                            .CircumferenceInches = birthAnthro.CircumferenceInches
                         Else
                             .CircumferenceInches = Nothing
                         End If
 
-                        .BirthMeasureIn = keep.BirthMeasureIn
+                        .BirthMeasureIn = birthAnthro.BirthMeasureIn
                     End If
                 End With
             Else
                 ' Stamps the record for this participant with the current time before it is
                 ' appended to the anthro list.
-                keep.Part_ID = participant.ID
-                keep.RecordedDt = DateTimeOffset.Now
-                keep.CollectedDt = New DateTimeOffset(keep.CollectedDt.Value.Date.Add(Date.Now.TimeOfDay()))
+                birthAnthro.Part_ID = participant.ID
+                birthAnthro.RecordedDt = DateTimeOffset.Now
+                birthAnthro.CollectedDt = New DateTimeOffset(birthAnthro.CollectedDt.Value.Date.Add(Date.Now.TimeOfDay()))
                 If checkAnthro Then
-                    keep.CircumferenceInches = keep.CircumferenceInches
+                    birthAnthro.CircumferenceInches = birthAnthro.CircumferenceInches
                 Else
-                    keep.CircumferenceInches = Nothing
+                    birthAnthro.CircumferenceInches = Nothing
                 End If
-                participant.cAnthroList.Add(keep)
+                participant.cAnthroList.Add(birthAnthro)
             End If
         End If
 
-        Dim discard As cAnthro = _anthros.Find(Function(p) Not p.BirthMeasureIn)
-        If discard IsNot Nothing Then
+        Dim nonBirthAnthro As cAnthro = _anthros.Find(Function(p) Not p.BirthMeasureIn)
+        If nonBirthAnthro IsNot Nothing Then
             ' Under PART, this record fills CurrentAnthro only when no birth-measure record was
             ' chosen. If one was chosen, this record takes the Else path and is appended to
             ' cAnthroList.
-            If keep Is Nothing AndAlso _HIEType.Equals(CType(EnumHIETypes.HealthInformationExchange_BWANTHRO_PART, Byte)) Then
+            If birthAnthro Is Nothing AndAlso _HIEType.Equals(CType(EnumHIETypes.HealthInformationExchange_BWANTHRO_PART, Byte)) Then
 
                 With participant.CurrentAnthro
                     If .isNew Then
-                        .CollectedDt = New DateTimeOffset(discard.CollectedDt.Value.Date.Add(Date.Now.TimeOfDay()))
-                        .WeightLBS = discard.WeightLBS
-                        .HeightInches = discard.HeightInches
+                        .CollectedDt = New DateTimeOffset(nonBirthAnthro.CollectedDt.Value.Date.Add(Date.Now.TimeOfDay()))
+                        .WeightLBS = nonBirthAnthro.WeightLBS
+                        .HeightInches = nonBirthAnthro.HeightInches
 
                         If checkAnthro Then
-                            .CircumferenceInches = discard.CircumferenceInches
+                            .CircumferenceInches = nonBirthAnthro.CircumferenceInches
                         Else
                             .CircumferenceInches = Nothing
                         End If
 
-                        .BirthMeasureIn = discard.BirthMeasureIn
+                        .BirthMeasureIn = nonBirthAnthro.BirthMeasureIn
                     End If
                 End With
             Else
-                discard.Part_ID = participant.ID
-                discard.RecordedDt = DateTimeOffset.Now
-                discard.CollectedDt = New DateTimeOffset(discard.CollectedDt.Value.Date.Add(Date.Now.TimeOfDay()))
+                nonBirthAnthro.Part_ID = participant.ID
+                nonBirthAnthro.RecordedDt = DateTimeOffset.Now
+                nonBirthAnthro.CollectedDt = New DateTimeOffset(nonBirthAnthro.CollectedDt.Value.Date.Add(Date.Now.TimeOfDay()))
                 If checkAnthro Then
-                    discard.CircumferenceInches = discard.CircumferenceInches
+                    nonBirthAnthro.CircumferenceInches = nonBirthAnthro.CircumferenceInches
                 Else
-                    discard.CircumferenceInches = Nothing
+                    nonBirthAnthro.CircumferenceInches = Nothing
                 End If
 
-                participant.cAnthroList.Add(discard)
+                participant.cAnthroList.Add(nonBirthAnthro)
             End If
         End If
 
@@ -326,7 +326,7 @@ Public Class HIEDataDisplayPresenter
         _pregnancies.Clear()
         _medDocs.Clear()
 
-        Dim anthroData As DataTable = Nothing
+        Dim HIEDataSingle As DataTable = Nothing
         Dim HIEData As Tuple(Of DataTable, DataTable, DataTable) = Nothing
         Dim HIEDate As Tuple(Of Date, Date) = Nothing
         Dim HIEDateSingle As Date
@@ -341,7 +341,7 @@ Public Class HIEDataDisplayPresenter
             HIEData = WorkItem.RootWorkItem.Items("HIEData")
             HIEDate = WorkItem.RootWorkItem.Items("HIEDate")
         Else
-            anthroData = WorkItem.RootWorkItem.Items("HIEData")
+            HIEDataSingle = WorkItem.RootWorkItem.Items("HIEData")
             HIEDateSingle = WorkItem.RootWorkItem.Items("HIEDate")
         End If
 
@@ -351,15 +351,15 @@ Public Class HIEDataDisplayPresenter
             Case EnumHIETypes.HealthInformationExchange_BWANTHRO_HPART
                 Me.View.DisplayAnthroAndBloodwork(HIEData.Item1, HIEDate.Item1, HIEData.Item2, HIEDate.Item2, HIEData.Item3)
             Case EnumHIETypes.HealthInformationExchange_PROGNANCY
-                Me.View.DisplayPregnancy(HIEDateSingle, anthroData)
+                Me.View.DisplayPregnancy(HIEDateSingle, HIEDataSingle)
             Case EnumHIETypes.HealthInformationExchange_INTPARENT, EnumHIETypes.HealthInformationExchange_INTCHILD
-                Me.View.DisplayInterview(HIEDateSingle, anthroData)
+                Me.View.DisplayInterview(HIEDateSingle, HIEDataSingle)
             Case EnumHIETypes.HealthInformationExchange_RX
                 ' RX results are written into this object from the root work item, not into the
                 ' participant directly.
                 _medDoc = WorkItem.RootWorkItem.Items("RxForMedDoc")
 
-                Me.View.DisplayMedDoc(HIEDateSingle, anthroData)
+                Me.View.DisplayMedDoc(HIEDateSingle, HIEDataSingle)
         End Select
     End Sub
 
@@ -371,18 +371,18 @@ Public Class HIEDataDisplayPresenter
 
         Select Case _HIEType
             Case EnumHIETypes.HealthInformationExchange_PROGNANCY
-                Dim firstPreg As HIEPregEventArgs = args
-                Dim foundpreg As cPregnancy = _pregnancies.Find(Function(p) p.ID.Equals(firstPreg.Id))
+                Dim pregArgs As HIEPregEventArgs = args
+                Dim foundpreg As cPregnancy = _pregnancies.Find(Function(p) p.ID.Equals(pregArgs.Id))
 
                 If foundpreg Is Nothing Then
-                    If firstPreg.Action = EnumHIEValidationAction.Add Then
+                    If pregArgs.Action = EnumHIEValidationAction.Add Then
                         _pregnancies.Add(New cPregnancy With
-                                             {.ID = firstPreg.Id,
-                                              .ExpectedDeliveryDt = firstPreg.ExpectedDeliveryDate,
-                                              .EffectiveDt = firstPreg.CollectedDate})
+                                             {.ID = pregArgs.Id,
+                                              .ExpectedDeliveryDt = pregArgs.ExpectedDeliveryDate,
+                                              .EffectiveDt = pregArgs.CollectedDate})
                     End If
                 Else
-                    If firstPreg.Action <> EnumHIEValidationAction.Add Then
+                    If pregArgs.Action <> EnumHIEValidationAction.Add Then
                         _pregnancies.Remove(foundpreg)
                     End If
                 End If

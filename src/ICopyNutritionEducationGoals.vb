@@ -1,6 +1,6 @@
 Public Interface ICopyNutritionEducationGoals
     ''' <summary>
-    ''' The only member of this contract: val, a read-write integer.
+    ''' The only member of this contract: the copy level, StateName.Individual or StateName.Family.
     ''' </summary>
-    Property val() As Integer
+    Property LevelType() As Integer
 End Interface

@@ -373,13 +373,13 @@ Public Class NewMemberPresenter
                     Next
 
                     If finalIncFamList.Count = 1 Then
-                        Dim name1 As String
+                        Dim name As String
                         If incFamMember.FullNameFirstNameFirst.Length > 40 Then
-                            name1 = incFamMember.FullNameFirstNameFirst.Substring(0, 40)
+                            name = incFamMember.FullNameFirstNameFirst.Substring(0, 40)
                         Else
-                            name1 = incFamMember.FullNameFirstNameFirst
+                            name = incFamMember.FullNameFirstNameFirst
                         End If
-                        finalIncFamList(0).Description = name1
+                        finalIncFamList(0).Description = name
                     End If
                 End If
             Next
@@ -1070,9 +1070,9 @@ Public Class NewMemberPresenter
                 For Each preg As cPregnancy In part.cPregnancyList
                     Dim fmhash = New Hashtable
                     fmhash.Add("FmemId", .ID)
-                    Dim infantcount As cInfantBorn = preg.cInfantBornList.FindFirstInTheList(fmhash)
-                    If Not infantcount Is Nothing Then
-                        infantcount.InfantFullName = fName
+                    Dim infantBorn As cInfantBorn = preg.cInfantBornList.FindFirstInTheList(fmhash)
+                    If Not infantBorn Is Nothing Then
+                        infantBorn.InfantFullName = fName
                     End If
                 Next
             Next
@@ -1879,10 +1879,10 @@ Public Class NewMemberPresenter
                 If Not part Is Nothing AndAlso Not cert Is Nothing Then
                     Dim appHash As New Hashtable
                     appHash.Add("ID", cert.App_ID)
-                    Dim thsiApp As cApplication = part.cApplicationList.FindFirstInTheList(appHash)
+                    Dim thisApp As cApplication = part.cApplicationList.FindFirstInTheList(appHash)
 
-                    If Not thsiApp Is Nothing Then
-                        newEndDt = thsiApp.VOCLastCertEndDt.Value.DateTime
+                    If Not thisApp Is Nothing Then
+                        newEndDt = thisApp.VOCLastCertEndDt.Value.DateTime
                     End If
                 End If
 
@@ -2060,7 +2060,7 @@ Public Class NewMemberPresenter
     ''' are passed over.
     ''' </summary>
     Public Function LatestApplicationCertification(ByVal currPart As cParticipant) As cCertification
-        Dim initialCertificationRec As cCertification = Nothing
+        Dim latestCertificationRec As cCertification = Nothing
 
         If Not currPart Is Nothing Then
             For Each item As cApplication In currPart.cApplicationList.OrderByDescending(Function(thisApp As cApplication) thisApp.ApplicationDt)
@@ -2068,10 +2068,10 @@ Public Class NewMemberPresenter
 
                 If Not item Is Nothing Then
                     For Each cert As cCertification In item.cCertificationList.OrderByDescending(Function(thisCert As cCertification) thisCert.StartDt)
-                        initialCertificationRec = cert
+                        latestCertificationRec = cert
                         Exit For
                     Next
-                    If Not initialCertificationRec Is Nothing Then
+                    If Not latestCertificationRec Is Nothing Then
                         ' have found the latest application certification record so
                         ' we exit
                         Exit For
@@ -2079,7 +2079,7 @@ Public Class NewMemberPresenter
                 End If
             Next
         End If
-        Return initialCertificationRec
+        Return latestCertificationRec
 
     End Function
 
