@@ -103,12 +103,10 @@ Public Class AliasesPresenter
     Public Function Validate(ByVal item As cFMAlias) As Boolean
         If item IsNot Nothing Then
             Dim oValidationResults As ValidationResults = Validation.Validate(item)
-            Dim strTempMessage As String = String.Empty ' Message from Error Controller
 
             Dim oErrorService As ErrorMessageController.Interface.Services.IErrorMessageService
             oErrorService = WorkItem.Services.Get(Of ErrorMessageController.Interface.Services.IErrorMessageService)()
 
-            Dim oList As New ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
             Dim oErrorMessage As ErrorMessageController.Interface.BusinessEntities.cErrorMessage
             ' Only the first result is reported, because the loop exits after one message. Each
             ' result's Message must hold a numeric error code, or Convert.ToInt32 throws; the
@@ -131,11 +129,9 @@ Public Class AliasesPresenter
     ''Validate 
     ''-----------------------------------------------
     Public Function ValidateAll() As Boolean
-        Dim strTempMessage As String = String.Empty ' Message from Error Controller
         Dim oErrorService As ErrorMessageController.Interface.Services.IErrorMessageService
         oErrorService = WorkItem.Services.Get(Of ErrorMessageController.Interface.Services.IErrorMessageService)()
 
-        Dim oList As New ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
         Dim oErrorMessage As ErrorMessageController.Interface.BusinessEntities.cErrorMessage
         'Validate the List.
         Dim isvalid As Boolean = True

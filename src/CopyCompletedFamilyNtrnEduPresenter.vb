@@ -157,7 +157,6 @@ Public Class CopyCompletedFamilyNtrnEduPresenter
                     Next
                 End If
                 ' create a new participant completed nutrition education as a task.
-                Dim cnetsks As List(Of cTask) = Me.Data.cFamilyCarePlanList
                 ' A record is added for every typed participant, even when no "Family Care Plan"
                 ' topic was found.
                 cNtrEd = New cCompletedNtrEd(True, participant.ID)

@@ -355,8 +355,7 @@ Public Class CopyNutritionEducationGoalsPresenter
                     If part.CurrentAnthro.WeightLBS IsNot Nothing Then val &= "Weight: " & part.CurrentAnthro.ConvertDecimaltoFraction(True, CDec(part.CurrentAnthro.WeightLBS.ToString), False) & " lbs Measurement Date: " & part.CurrentAnthro.RecordedDtString & vbCrLf
                 End If
                 If part.WeightGainInLBsPP IsNot Nothing Then val &= "Weight Gained: " & part.WeightGainInLBsPP.Value.ToString("##0") & " lbs" & vbCrLf
-                Dim Pregnancy As New cPregnancy
-                Pregnancy = part.LatestPregnancyRecord
+                Dim Pregnancy As cPregnancy = part.LatestPregnancyRecord
 
                 Dim ppweeks As Integer
                 Dim ppmonths As Integer

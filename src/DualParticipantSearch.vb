@@ -161,8 +161,7 @@ Public Class DualParticipantSearch
         End If
         ' Set before the search so that later status messages can enable Next.
         _searchClicked = True
-        Dim list As New TALMEBEX.Infrastructure.Interface.BusinessEntities.ClientList(Of TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cDualParticipantSearch)
-        list = _presenter.GetSearchResults(firstName, chkFirstName.Checked, lastName, chkLastName.Checked, sex, dob).cDualParticipantSearchList
+        Dim list As TALMEBEX.Infrastructure.Interface.BusinessEntities.ClientList(Of TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cDualParticipantSearch) = _presenter.GetSearchResults(firstName, chkFirstName.Checked, lastName, chkLastName.Checked, sex, dob).cDualParticipantSearchList
         BindFilteredList(list)
     End Sub
 
@@ -223,9 +222,7 @@ Public Class DualParticipantSearch
         Dim values(columns.Count - 1) As Object
         Dim i As Int16 = 0
         For i = 0 To values.Length - 1
-            Dim value As Object = instance.GetType().GetProperty(columns(i)).GetValue(instance, Nothing)
-
-            values(i) = value
+            values(i) = instance.GetType().GetProperty(columns(i)).GetValue(instance, Nothing)
         Next
         Return values
     End Function
@@ -233,9 +230,7 @@ Public Class DualParticipantSearch
 
     Private Sub grdSearchResults_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdSearchResults.ColumnHeaderMouseClick
         If Me.grdSearchResults.RowCount > 0 Then
-            Dim temp As Integer = e.ColumnIndex
-            Dim columnname As String = Me.grdSearchResults.Columns(temp).DataPropertyName
-            Dim sortexpression As String = Me.grdSearchResults.Columns(temp).DataPropertyName
+            Dim sortexpression As String = Me.grdSearchResults.Columns(e.ColumnIndex).DataPropertyName
 
             ' Every header click is recorded so it can be compared with the one before.
             clickeditems.Add(sortexpression)
@@ -260,10 +255,10 @@ Public Class DualParticipantSearch
             End If
 
             If order = 0 Then
-                Me.grdSearchResults.Sort(Me.grdSearchResults.Columns(temp), System.ComponentModel.ListSortDirection.Ascending)
+                Me.grdSearchResults.Sort(Me.grdSearchResults.Columns(e.ColumnIndex), System.ComponentModel.ListSortDirection.Ascending)
                 Asc = True
             Else
-                Me.grdSearchResults.Sort(Me.grdSearchResults.Columns(temp), System.ComponentModel.ListSortDirection.Descending)
+                Me.grdSearchResults.Sort(Me.grdSearchResults.Columns(e.ColumnIndex), System.ComponentModel.ListSortDirection.Descending)
                 Asc = False
             End If
             Me.grdSearchResults.Refresh()

@@ -61,9 +61,6 @@ Public Class EndorserProxyHistory
     ''' </summary>
     Private Sub SetBindingSource() Implements IEndorserProxyHistory.SetBindingSource
         bsFamilyMember.DataSource = _presenter.FamilyMember
-        For Each item As cProxyEndorserApproval In _presenter.FamilyMember.cProxyEndorserApprovalList
-            Dim type = item.MemberTypeCd
-        Next
         bsHistory.DataSource = _presenter.FamilyMember.cProxyEndorserApprovalList
     End Sub
 #End Region

@@ -477,10 +477,8 @@ Public Class EnrollmentPresenter : Inherits Infrastructure.Interface.Presenter(O
     ''' This is a new function that will capture removed Participant Issuances.
     ''' </summary>
     ''' <param name="incF">cIncomeFamily</param>
-    ''' <param name="participantEBTIssuance">cParticipantEBTIssuance</param>
-    Public Sub EUIssuanceRemoved(ByVal incF As cIncomeFamily, ByVal participantEBTIssuance As cParticipantEBTIssuance)
-        Dim issuance As cParticipantEBTIssuance = participantEBTIssuance
-
+    ''' <param name="issuance">cParticipantEBTIssuance</param>
+    Public Sub EUIssuanceRemoved(ByVal incF As cIncomeFamily, ByVal issuance As cParticipantEBTIssuance)
         ' Add it to the Removed Issuance list as a historical backup.
         Dim eurbEntity As New cEUIssuanceRemoved
         eurbEntity.ID = System.Guid.NewGuid

@@ -87,7 +87,6 @@ Public Class FamilyMemberHistoryPresenter
     Public Sub GetErrorMessage()
         Dim strErrorMsg As String = String.Empty
         Dim errorService As IErrorMessageService = WorkItem.Services.Get(Of IErrorMessageService)()
-        Dim col As New ClientList(Of TALMEBEX.ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
         Dim errorMsg As TALMEBEX.ErrorMessageController.Interface.BusinessEntities.cErrorMessage = errorService.GetErrorMessage(50551)
         errorMsg.PublicErrorDc = String.Format(errorMsg.PublicErrorDc, "Family Member History", "Participant Information")
         strErrorMsg = errorMsg.PublicErrorDc

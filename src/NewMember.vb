@@ -411,7 +411,6 @@ Public Class NewMember
 
                         End If
                     ElseIf Not member Is Nothing AndAlso Not member.BirthDt.HasValue AndAlso member.BirthDtDate.HasValue Then
-                        Dim testDate As Date = member.BirthDtDate.Value.ToUniversalTime.Date
                         Me.Presenter.ConfirmDateBirth(_updateDOB)
                         Me.setAgeLabel()
                         Me.CategoryWarningMessage()

@@ -260,7 +260,7 @@ Public Class NewMemberPresenter
 
         End If
 
-        Dim objFamilyMember As New cFamilyMember
+        Dim objFamilyMember As cFamilyMember
         GatherLoginUserInfo()
         If Not (_datamodule Is Nothing) Then
             GetPermissionforclinic(_datamodule.CurrentFamilyClinicID)
@@ -1162,7 +1162,6 @@ Public Class NewMemberPresenter
     Public Function GetPermissionforclinic(ByVal clinicID As Guid) As Boolean
 
         Dim thislocalAgency As cLocalAgency = Nothing
-        Dim l_oLA_ID As Guid
         If Not (_datamodule Is Nothing) AndAlso _datamodule.CurrentFamilyClinicID <> Guid.Empty Then
             Dim currentClinic As cClinicList = _localAgencyService.GetClinic(_datamodule.CurrentFamilyClinicID)
 
@@ -1189,7 +1188,6 @@ Public Class NewMemberPresenter
     Public Function ConfirmDateBirth(ByVal specPerm As Boolean) As Boolean
         Dim ret As Boolean = False
         Dim errorService As IErrorMessageService = WorkItem.Services.Get(Of IErrorMessageService)(True)
-        Dim error_message As New StringBuilder
 
         If specPerm Then
             If MessageBox.Show(errorService.GetErrorMessage(10606).PublicErrorDc, "Information", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
